@@ -10,6 +10,7 @@ Friend Class OverwriteDialog
         End Get
         Set(ByVal Value As String)
             mTitle = Value
+            Me.Text = Value
 
         End Set
     End Property

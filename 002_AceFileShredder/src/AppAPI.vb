@@ -17,7 +17,7 @@ End Class
 
 Public Class AppAPI
 
-    Dim API_URL As String = "http://api.example"
+    Dim API_URL As String = If(Environment.GetEnvironmentVariable("ACESHREDDER_API_URL"), "http://api.example")
     Shared API_TIMEOUT As Integer = 8500
     Dim m_hddserial As String
     Dim m_xhddserial As String ' Only used for serial switching
@@ -147,7 +147,7 @@ Public Class AppAPI
                         request.ContentType = "application/x-www-form-urlencoded"
                         request.ContentLength = postData.Length + 2
                         writeStram = New StreamWriter(request.GetRequestStream)
-                        writeStram.WriteLine(postData)
+                        writeStram.Write(postData & vbCrLf)
                         writeStram.Close()
 
                         'Get the response from the server and pass the result to the webPageReader object.

@@ -103,7 +103,7 @@ Module globals
         ReleaseDC(0, desktopDC)
 
         ' With no stored key the trial status is asked for. Otherwise the stored key is checked.
-        Dim key As String = myAppSettings.getValue("Key")
+        Dim key As String = myAppSettings.getValue("key")
         If key Is Nothing Then
             Select Case myAPI.ActiveTrialKey
                 Case AppAPI.AuthStatus.AUTHORIZED

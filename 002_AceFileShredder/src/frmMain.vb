@@ -99,6 +99,9 @@ Public Class frmMain
 
         SetWindowText(Me.Handle, System.Reflection.Assembly.GetExecutingAssembly.GetName.Name)
         chkStartup.Checked = myAppSettings.isInStartup
+        AppContext.appIcon.ContextMenu = mnuTray
+        AddHandler AppContext.DoubleClick, AddressOf iconDblClick
+        AppContext.showIcon()
         appState = ApplicationState.DOING_SOMETHING ' AFTER loading all form settings
         Me.Visible = True ' Continue to show app
         TopMost = True
