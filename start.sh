@@ -1,12 +1,12 @@
 #!/usr/bin/env bash
 # Starts the built program under Mono (build first: see README.md), with the licence server's
 # stand-in on 127.0.0.1. Arguments go to the program, e.g. ./start.sh /reg
-# Uses the DISPLAY it is given. LICENCE_PORT picks the stand-in's port (default 8765).
+# Uses the DISPLAY it is given. LICENCE_PORT picks the stand-in's port (default: a random one).
 set -eu
 root="$(cd "$(dirname "$0")" && pwd)"
 app="$root/002_AceFileShredder/src/bin/Debug/net48/AceFileShredder.exe"
 server="$root/stubs/LicenceServer/bin/Debug/net48/LicenceServer.exe"
-port="${LICENCE_PORT:-8765}"
+port="${LICENCE_PORT:-$((20000 + RANDOM % 40000))}"
 
 # Windows always has HKLM\...\CurrentVersion\InstallDate; Mono's registry (files) lacks it.
 # Seed it with this machine's install time, keeping a value already there.
@@ -22,7 +22,7 @@ fi
 mono "$server" "$port" &
 server_pid=$!
 trap 'kill $server_pid 2>/dev/null' EXIT
-sleep 1
+for _ in $(seq 50); do (echo > "/dev/tcp/127.0.0.1/$port") 2>/dev/null && break; sleep 0.2; done
 export ACESHREDDER_API_URL="${ACESHREDDER_API_URL:-http://127.0.0.1:$port/}"
 export MONO_IOMAP="${MONO_IOMAP:-all}"
 mono "$app" "$@"
