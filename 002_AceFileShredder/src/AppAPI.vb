@@ -155,7 +155,11 @@ Public Class AppAPI
                         response = request.GetResponse()
                         webPageReader = New StreamReader(response.GetResponseStream())
                         errorCount = 0
-                        Return webPageReader.ReadToEnd()
+                        ' The response is closed once read: each one left open holds one of the
+                        ' few connections allowed to the server, and later requests time out.
+                        Using response
+                            Return webPageReader.ReadToEnd()
+                        End Using
                     Catch postError
                         strMsg = postError.Message
                         errorCount = errorCount + 1
