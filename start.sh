@@ -19,6 +19,9 @@ if ! grep -qs 'name="InstallDate"' "$dir/values.xml"; then
   printf '<value name="InstallDate"\ntype="int">%s</value>\n</values>\n' "$installed" >> "$dir/values.xml"
 fi
 
+# The start-up list's key, which Windows always has too.
+mkdir -p "$HOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run"
+
 mono "$server" "$port" &
 server_pid=$!
 trap 'kill $server_pid 2>/dev/null' EXIT

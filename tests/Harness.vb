@@ -22,6 +22,8 @@ Public Module TestEnv
             Dim k As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows NT\CurrentVersion")
             If k.GetValue("InstallDate") Is Nothing Then k.SetValue("InstallDate", CInt(DateTime.UtcNow.Subtract(New DateTime(1970, 1, 1)).TotalSeconds), RegistryValueKind.DWord)
             k.Close()
+            ' Another key that Windows always has: the one that holds the start-up list.
+            Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
             Dim listener As New HttpListener
             Dim rnd As New Random
             Do
@@ -80,7 +82,11 @@ Public Module TestEnv
     End Function
 
     Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(target)
+        Dim type As Type = target.GetType()
+        While type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic) Is Nothing
+            type = type.BaseType
+        End While
+        Return type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(target)
     End Function
 
     Public Sub Pump(ByVal ms As Integer)
@@ -97,7 +103,7 @@ Public Module TestEnv
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
         Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
         While Not condition()
-            If DateTime.Now > until Then Throw New TimeoutException("condition not met")
+            If DateTime.Now > until Then Throw New TimeoutException("condition not met; windows seen: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & If(f.Visible, "", "(hidden)"))))
             Application.DoEvents()
             Thread.Sleep(20)
         End While

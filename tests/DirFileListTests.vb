@@ -1,0 +1,37 @@
+Imports DirFileList
+
+Public Class DirFileListTests
+
+    <Fact>
+    Public Sub DriveComboListsThisMachinesDrivesWhenShown()
+        Dim combo As New DriveCombo
+        Assert.Empty(combo.Items)
+        combo.ShowDrives = True
+        Dim expected As String() = DriveInfo.GetDrives().Select(Function(d) d.RootDirectory.FullName.TrimEnd("/"c) & "/").ToArray()
+        Assert.Equal(expected, combo.Items.Cast(Of String)().ToArray())
+        Assert.All(combo.Items.Cast(Of String)(), Sub(item) Assert.EndsWith(Path.DirectorySeparatorChar, item))
+        combo.ShowDrives = False
+        Assert.Empty(combo.Items)
+    End Sub
+
+    <Fact>
+    Public Sub OverwriteDialogShowsItsTitleAndAnswers()
+        Dim dialog As New OverwriteDialog
+        dialog.Title = "Replace?"
+        dialog.Message = "b.txt exists."
+        Assert.Equal("Replace?", dialog.Text)
+        Assert.Equal("Always replace", dialog.chkRemember.Text)
+        Assert.False(dialog.Remember)
+        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
+                                                                 CType(d, OverwriteDialog).chkRemember.Checked = True
+                                                                 CType(d, OverwriteDialog).btnYes.PerformClick()
+                                                             End Sub))
+            Assert.Equal(DialogResult.Yes, dialog.ShowDialog())
+        End Using
+        Assert.True(dialog.Remember)
+        dialog = New OverwriteDialog
+        Using closer As New DialogCloser(New Action(Of Form)(Sub(d) CType(d, OverwriteDialog).Button1.PerformClick()))
+            Assert.Equal(DialogResult.No, dialog.ShowDialog())
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,302 @@
+Imports Microsoft.Win32
+
+''' <summary>
+''' The main window behind the licence check: shredding, the free-space wipe, its settings, the
+''' tray menu, and the trial countdown.
+''' </summary>
+Public Class ShredTests
+    Inherits ProgramTest
+
+    Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "shredder-test-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(work)
+    End Sub
+
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
+        If Directory.Exists(work) Then Directory.Delete(work, True)
+    End Sub
+
+    Private Function NewFile(ByVal name As String, ByVal size As Integer) As String
+        Dim p As String = Path.Combine(work, name)
+        Directory.CreateDirectory(Path.GetDirectoryName(p))
+        File.WriteAllBytes(p, Enumerable.Repeat(CByte(255), size).ToArray())
+        Return p
+    End Function
+
+    ''' <summary>
+    ''' The main window, loaded as the program shows it. The test host's own arguments hold a
+    ''' colon, so Load takes one as a path to shred: that confirmation is answered, and the (empty)
+    ''' shred is let finish.
+    ''' </summary>
+    Private Function NewMain() As frmMain
+        Dim f As New frmMain
+        Using closer As New DialogCloser(Confirm)
+            AceFileShredder.globals.AppContext.MainForm = f
+            f.Show()
+            Pump(1500)
+            WaitFor(Function() Not TheClass.ProgressDone AndAlso f.pbBar.Value = 0)
+        End Using
+        Return f
+    End Function
+
+    Private Sub Setting(ByVal name As String, ByVal value As Object)
+        If value Is Nothing Then myAppSettings.delValue(name) Else myAppSettings.setValue(name, value)
+    End Sub
+
+    ''' <summary>A file whose rename is blocked keeps what the wipe left in it (FileWiper renames
+    ''' every file to this name first).</summary>
+    Private Sub BlockRename()
+        Directory.CreateDirectory(Path.Combine(work, New String("0"c, 87), "x"))
+    End Sub
+
+    ''' <summary>Yes, as a person clicks it.</summary>
+    Private ReadOnly Confirm As New Action(Of Form)(Sub(d) CType(d, frmConfirm).cmdConfirm.PerformClick())
+
+    Private Function Drop(ByVal ParamArray paths() As String) As DragEventArgs
+        Return New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+    End Function
+
+    <Fact>
+    Public Sub DroppedFilesAreConfirmedOverwrittenRenamedAndDeleted()
+        Dim f As frmMain = NewMain()
+        Setting("PromptConfirm", 0)
+        Dim a As String = NewFile("a.txt", 4000)
+        Dim b As String = NewFile("b.txt", 20)
+        Dim maxPass As Integer
+        Using closer As New DialogCloser(Confirm)
+            CallPrivate(f, "Label1_DragDrop", f.Label1, Drop(a, b))
+            WaitFor(Function()
+                        maxPass = Math.Max(maxPass, TheClass.ProgressPass)
+                        Return f.lblStatus3.Text.EndsWith("Done.")
+                    End Function, 20)
+            Assert.Equal(1, closer.Seen.Count)
+        End Using
+        Assert.False(File.Exists(a))
+        Assert.False(File.Exists(b))
+        Assert.Empty(Directory.GetFileSystemEntries(work))
+        Assert.Equal(1, maxPass)
+        Assert.Equal("Shredding File ""b.txt""... Done.", f.lblStatus3.Text)
+        Assert.Equal("Randomizing File Properies, Date, and Time...", f.lblStatus4.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedFilesShredWithoutConfirmWhenTurnedOffAndCancelStops()
+        Dim f As frmMain = NewMain()
+        Dim confirm As New frmConfirm
+        confirm.chkConfirm.Checked = True
+        Assert.NotEqual(0, CInt(myAppSettings.getValue("PromptConfirm")))
+        f.rdoDoD.Checked = True
+        Dim a As String = NewFile("dropped.bin", 100000)
+        Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {a}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        Using closer As New DialogCloser(DialogResult.Cancel)
+            CallPrivate(f, "Label1_DragDrop", f.Label1, drop)
+            WaitFor(Function() TheClass.ProgressPass >= 2)
+            CallPrivate(f, "cmdShredFiles_Click", Nothing, EventArgs.Empty)
+            Pump(500)
+            Assert.Empty(closer.Seen)
+        End Using
+        Assert.Equal("File Shred Canceled", f.lblStatus4.Text)
+        Assert.True(File.Exists(a))
+        Assert.DoesNotContain(CByte(255), File.ReadAllBytes(a).Take(8))
+    End Sub
+
+    <Fact>
+    Public Sub DoDShredsInThirteenPassesAndScrambleMovesTheDatesBack()
+        Dim f As frmMain = NewMain()
+        Setting("PromptConfirm", -1)
+        f.rdoDoD.Checked = True
+        f.chkScramble.Checked = True
+        BlockRename()
+        Dim a As String = NewFile("kept.bin", 20000)
+        Dim started As DateTime = DateTime.Now.AddSeconds(-1)
+        Dim maxPass As Integer
+        CallPrivate(f, "Label1_DragDrop", f.Label1, New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {a}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        WaitFor(Function()
+                    maxPass = Math.Max(maxPass, TheClass.ProgressPass)
+                    Return f.imgChecked6.Visible
+                End Function)
+        Assert.Equal(13, maxPass)
+        Assert.True(File.GetLastWriteTime(a) < started)
+        Assert.True(File.GetCreationTime(a) < started)
+    End Sub
+
+    <Theory>
+    <InlineData(1)>
+    <InlineData(7)>
+    <InlineData(8)>
+    <InlineData(9)>
+    <InlineData(16)>
+    <InlineData(17)>
+    Public Sub WipeOverwritesEveryByteAtSizesAroundItsChunk(ByVal size As Integer)
+        BlockRename()
+        Dim a As String = NewFile("chunk.bin", size)
+        Dim wiper As New FileWiper
+        wiper.SetProgressCallback(Sub(p, file, pass)
+                                  End Sub)
+        wiper.SetSetupCallback(Sub(name)
+                               End Sub)
+        wiper.SetFinishCallback(Sub()
+                                End Sub)
+        TheClass.ProgressDone = False
+        wiper.FileFolderWipe({a}, False, 1)
+        WaitFor(Function() TheClass.ProgressDone)
+        TheClass.ProgressDone = False
+        Dim bytes() As Byte = File.ReadAllBytes(a)
+        Assert.Equal(size, bytes.Length)
+        Assert.DoesNotContain(CByte(255), bytes)
+    End Sub
+
+    <Fact>
+    Public Sub CommandLinePathsAreShredded()
+        Dim a As String = NewFile("from:command line.txt", 100)
+        Registry.CurrentUser.CreateSubKey(SETTINGS).SetValue("key", "AAAA-BBBB-CCCC-DDDD-EEEE-FFFF")
+        Registry.CurrentUser.OpenSubKey(SETTINGS).Flush()
+        TestEnv.Answers.Clear()
+        TestEnv.Answer = "STATUS: 1" & vbLf & "DEMO: 0" & vbLf
+        Dim code As Integer
+        Dim out As String = RunChild(code, "OK", "CHILD_LINGER=4", a)
+        Assert.True(out.Contains("frmMain:"), out)
+        Assert.False(File.Exists(a), out)
+    End Sub
+
+    <Fact>
+    Public Sub ShredFolderWipesEverySubfolderAndTheFolder()
+        Dim f As frmMain = NewMain()
+        Setting("PromptConfirm", Nothing)
+        Dim folder As String = Path.Combine(work, "folder")
+        NewFile("folder/top.txt", 30)
+        NewFile("folder/sub/one.txt", 30)
+        NewFile("folder/sub/deeper/two.txt", 30)
+        Using closer As New DialogCloser(Confirm)
+            CallPrivate(f, "Label1_DragDrop", f.Label1, Drop(folder))
+            WaitFor(Function() Not Directory.Exists(folder) AndAlso f.imgChecked6.Visible)
+            Assert.Equal(1, closer.Seen.Count)
+        End Using
+        Assert.Empty(Directory.GetFileSystemEntries(work))
+    End Sub
+
+    ''' <summary>
+    ''' Only ever on the small loop-mounted drive that .ci/run makes (WIPE_TEST_DRIVE).
+    ''' </summary>
+    <Fact>
+    Public Sub WipeFreeSpaceFillsTheChosenDriveThenDeletesTheFillFiles()
+        Dim drive As String = Environment.GetEnvironmentVariable("WIPE_TEST_DRIVE")
+        Assert.True(drive IsNot Nothing AndAlso drive <> "/", "WIPE_TEST_DRIVE must name a small loop-mounted drive: see .ci/run")
+        If Not drive.EndsWith("/") Then drive &= "/"
+        Dim f As frmMain = NewMain()
+        Dim before As String = f.Label1.Text
+        Using closer As New DialogCloser(DialogResult.Cancel)
+            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+            Assert.Contains("Wipe Free Disk Space|", closer.All())
+        End Using
+        Assert.Equal(before, f.Label1.Text)
+        Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
+
+        Dim choose As Action(Of Form) = Sub(dialog)
+                                            Dim w As frmWipe = CType(dialog, frmWipe)
+                                            w.DriveCombo1.SelectedItem = drive
+                                            w.btnWipeFreeSpace.PerformClick()
+                                        End Sub
+        Dim least As Long = Long.MaxValue
+        Dim watching As Boolean = True
+        Dim watcher As New Threading.Thread(Sub()
+                                                While watching
+                                                    least = Math.Min(least, New DriveInfo(drive).AvailableFreeSpace)
+                                                    Threading.Thread.Sleep(5)
+                                                End While
+                                            End Sub)
+        watcher.Start()
+        Using closer As New DialogCloser(choose)
+            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+        End Using
+        watching = False
+        watcher.Join()
+        Assert.StartsWith("All Free Disk Space On Drive " & drive & " Has Been Successfully Wiped.", f.Label1.Text)
+        Assert.True(least < 100000, "least free: " & least)
+        Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
+
+        ' Stop part-way: the fill files made so far are deleted.
+        Dim stopper As New Timer With {.Interval = 300}
+        AddHandler stopper.Tick, Sub()
+                                     stopper.Stop()
+                                     CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+                                 End Sub
+        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
+                                                                 choose(d)
+                                                                 stopper.Start()
+                                                             End Sub))
+            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.StartsWith("Disk Wipe Canceled On Drive " & drive, f.Label1.Text)
+        Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
+        Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAreAppliedAtLoadAndKept()
+        Setting("WipeMethod", 1)
+        Setting("ScrambleNames", 7)
+        Setting("RightClickSupport", 1)
+        Dim run As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+        run.SetValue("AceFileShredder", "x")
+        Dim f As frmMain = NewMain()
+        Assert.True(f.rdoDoD.Checked)
+        Assert.True(f.chkScramble.Checked)
+        Assert.Equal(1, myAppSettings.getValue("ScrambleNames"))
+        Assert.True(f.chkRightClick.Checked)
+        Assert.Contains("%L", CStr(Registry.ClassesRoot.OpenSubKey("*\\shell\\WipeFile\\command").GetValue(Nothing)))
+        Assert.True(f.chkStartup.Checked)
+
+        f.rdoQuick.Checked = True
+        CallPrivate(f, "rdoQuick_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("0", myAppSettings.getValue("WipeMethod"))
+        f.chkScramble.Checked = False
+        Assert.Equal(0, myAppSettings.getValue("ScrambleNames"))
+        f.chkRightClick.Checked = False
+        Assert.Equal(0, myAppSettings.getValue("RightClickSupport"))
+        Assert.Null(Registry.ClassesRoot.OpenSubKey("*\shell\WipeFile"))
+        f.chkStartup.Checked = False
+        Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("AceFileShredder"))
+        f.chkStartup.Checked = True
+        Assert.Equal(Application.ExecutablePath, Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("AceFileShredder"))
+        f.chkStartup.Checked = False
+    End Sub
+
+    <Fact>
+    Public Sub TrayMenuOpensAboutWithTheKeyAndVersion()
+        TestEnv.Answers.Clear()
+        TestEnv.Answer = "STATUS: 1" & vbLf & "DEMO: 0" & vbLf
+        myAPI.SetKey("AAAA-BBBB-CCCC-DDDD-EEEE-FFFF")
+        Dim f As frmMain = NewMain()
+        Dim tray As NotifyIcon = AceFileShredder.globals.AppContext.appIcon
+        Assert.True(tray.Visible)
+        Assert.Same(f.mnuTray, tray.ContextMenu)
+        f.Visible = False
+        CallPrivate(AceFileShredder.globals.AppContext, "dblClick", tray, EventArgs.Empty)
+        Assert.True(f.Visible)
+
+        Dim about As String = Nothing
+        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
+                                                                 about = CType(d, frmAbout).lblLisc.Text & "|" & CType(d, frmAbout).lblVer.Text
+                                                                 d.Close()
+                                                             End Sub))
+            CallPrivate(f, "mnuAbout_Click", f.mnuAbout, EventArgs.Empty)
+        End Using
+        Assert.StartsWith("License Code: AAAA-BBBB-CCCC-DDDD-EEEE-FFFF|", about)
+        Assert.EndsWith(" " & Application.ProductVersion, about)
+    End Sub
+
+    <Fact>
+    Public Sub TrialCountdownEndsTheProgramAtZero()
+        Registry.CurrentUser.CreateSubKey(SETTINGS).SetValue("key", "TRIA-LKEY")
+        Registry.CurrentUser.OpenSubKey(SETTINGS).Flush()
+        TestEnv.Answers.Clear()
+        TestEnv.Answer = "STATUS: 1" & vbLf & "DEMO: 1" & vbLf & "ZTIME: 2" & vbLf
+        Dim code As Integer
+        Dim out As String = RunChild(code, "No", "CHILD_LINGER=8")
+        Assert.True(code = 0, out)
+        Assert.Contains("Trial Expired!|Your Trial Period Has Expired", out)
+    End Sub
+End Class
