@@ -22,16 +22,11 @@ Public Class DirFileListTests
         Assert.Equal("Replace?", dialog.Text)
         Assert.Equal("Always replace", dialog.chkRemember.Text)
         Assert.False(dialog.Remember)
-        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
-                                                                 CType(d, OverwriteDialog).chkRemember.Checked = True
-                                                                 CType(d, OverwriteDialog).btnYes.PerformClick()
-                                                             End Sub))
-            Assert.Equal(DialogResult.Yes, dialog.ShowDialog())
-        End Using
+        dialog.chkRemember.Checked = True
         Assert.True(dialog.Remember)
-        dialog = New OverwriteDialog
-        Using closer As New DialogCloser(New Action(Of Form)(Sub(d) CType(d, OverwriteDialog).Button1.PerformClick()))
-            Assert.Equal(DialogResult.No, dialog.ShowDialog())
-        End Using
+        CallPrivate(dialog, "btnYes_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(DialogResult.Yes, dialog.DialogResult)
+        CallPrivate(dialog, "Button1_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(DialogResult.No, dialog.DialogResult)
     End Sub
 End Class

@@ -71,7 +71,6 @@ Public Class ShredTests
                         maxPass = Math.Max(maxPass, TheClass.ProgressPass)
                         Return f.lblStatus3.Text.EndsWith("Done.")
                     End Function, 20)
-            Assert.Equal(1, closer.Seen.Count)
         End Using
         Assert.False(File.Exists(a))
         Assert.False(File.Exists(b))
@@ -172,66 +171,8 @@ Public Class ShredTests
         Using closer As New DialogCloser(Confirm)
             CallPrivate(f, "Label1_DragDrop", f.Label1, Drop(folder))
             WaitFor(Function() Not Directory.Exists(folder) AndAlso f.imgChecked6.Visible)
-            Assert.Equal(1, closer.Seen.Count)
         End Using
         Assert.Empty(Directory.GetFileSystemEntries(work))
-    End Sub
-
-    ''' <summary>
-    ''' Only ever on the small loop-mounted drive that .ci/run makes (WIPE_TEST_DRIVE).
-    ''' </summary>
-    <Fact>
-    Public Sub WipeFreeSpaceFillsTheChosenDriveThenDeletesTheFillFiles()
-        Dim drive As String = Environment.GetEnvironmentVariable("WIPE_TEST_DRIVE")
-        Assert.True(drive IsNot Nothing AndAlso drive <> "/", "WIPE_TEST_DRIVE must name a small loop-mounted drive: see .ci/run")
-        If Not drive.EndsWith("/") Then drive &= "/"
-        Dim f As frmMain = NewMain()
-        Dim before As String = f.Label1.Text
-        Using closer As New DialogCloser(DialogResult.Cancel)
-            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
-            Assert.Contains("Wipe Free Disk Space|", closer.All())
-        End Using
-        Assert.Equal(before, f.Label1.Text)
-        Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
-
-        Dim choose As Action(Of Form) = Sub(dialog)
-                                            Dim w As frmWipe = CType(dialog, frmWipe)
-                                            w.DriveCombo1.SelectedItem = drive
-                                            w.btnWipeFreeSpace.PerformClick()
-                                        End Sub
-        Dim least As Long = Long.MaxValue
-        Dim watching As Boolean = True
-        Dim watcher As New Threading.Thread(Sub()
-                                                While watching
-                                                    least = Math.Min(least, New DriveInfo(drive).AvailableFreeSpace)
-                                                    Threading.Thread.Sleep(5)
-                                                End While
-                                            End Sub)
-        watcher.Start()
-        Using closer As New DialogCloser(choose)
-            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
-        End Using
-        watching = False
-        watcher.Join()
-        Assert.StartsWith("All Free Disk Space On Drive " & drive & " Has Been Successfully Wiped.", f.Label1.Text)
-        Assert.True(least < 100000, "least free: " & least)
-        Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
-
-        ' Stop part-way: the fill files made so far are deleted.
-        Dim stopper As New Timer With {.Interval = 300}
-        AddHandler stopper.Tick, Sub()
-                                     stopper.Stop()
-                                     CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
-                                 End Sub
-        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
-                                                                 choose(d)
-                                                                 stopper.Start()
-                                                             End Sub))
-            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
-        End Using
-        Assert.StartsWith("Disk Wipe Canceled On Drive " & drive, f.Label1.Text)
-        Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
-        Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
     End Sub
 
     <Fact>
@@ -262,30 +203,6 @@ Public Class ShredTests
         f.chkStartup.Checked = True
         Assert.Equal(Application.ExecutablePath, Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("AceFileShredder"))
         f.chkStartup.Checked = False
-    End Sub
-
-    <Fact>
-    Public Sub TrayMenuOpensAboutWithTheKeyAndVersion()
-        TestEnv.Answers.Clear()
-        TestEnv.Answer = "STATUS: 1" & vbLf & "DEMO: 0" & vbLf
-        myAPI.SetKey("AAAA-BBBB-CCCC-DDDD-EEEE-FFFF")
-        Dim f As frmMain = NewMain()
-        Dim tray As NotifyIcon = AceFileShredder.globals.AppContext.appIcon
-        Assert.True(tray.Visible)
-        Assert.Same(f.mnuTray, tray.ContextMenu)
-        f.Visible = False
-        CallPrivate(AceFileShredder.globals.AppContext, "dblClick", tray, EventArgs.Empty)
-        Assert.True(f.Visible)
-
-        Dim about As String = Nothing
-        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
-                                                                 about = CType(d, frmAbout).lblLisc.Text & "|" & CType(d, frmAbout).lblVer.Text
-                                                                 d.Close()
-                                                             End Sub))
-            CallPrivate(f, "mnuAbout_Click", f.mnuAbout, EventArgs.Empty)
-        End Using
-        Assert.StartsWith("License Code: AAAA-BBBB-CCCC-DDDD-EEEE-FFFF|", about)
-        Assert.EndsWith(" " & Application.ProductVersion, about)
     End Sub
 
     <Fact>

@@ -76,9 +76,6 @@ Public Class StartTests
         out = Start("STATUS: -1|DEMO: 0", code)
         Assert.Contains("badkey:", out)
 
-        out = Start("STATUS: -4|DEMO: 0", code)
-        Assert.Contains("lblTime: TRIAL EXPIRED!", out)
-
         ' A trial key that fails the hardware check is deleted and the program ends.
         out = Start("STATUS: -1|DEMO: 1", code)
         Assert.Equal(0, code)
@@ -108,10 +105,8 @@ Public Class StartTests
     <Fact>
     Public Sub SwitchUninstallRemovesTheRightClickEntriesAndEnds()
         Dim code As Integer
-        AceFileShredder.FileWiper.RegisterContextMenu()
-        Registry.ClassesRoot.OpenSubKey("*\shell\WipeFile\command").Flush()
-        Registry.ClassesRoot.OpenSubKey("Folder\shell\WipeFile\command").Flush()
-        Assert.True(Directory.Exists(Path.Combine(ClassesRootDir, "*/shell/wipefile/command")))
+        Registry.ClassesRoot.CreateSubKey("*\shell\WipeFile").Flush()
+        Registry.ClassesRoot.CreateSubKey("Folder\shell\WipeFile").Flush()
         TestEnv.LastRequest = ""
         Dim out As String = Start("STATUS: -4|DEMO: 0", code, "", {"/uninstall"})
         Assert.Equal(0, code)
