@@ -126,8 +126,10 @@ Public Module TestEnv
         Next
         Dim p As Process = Process.Start(psi)
         Dim err As Threading.Tasks.Task(Of String) = p.StandardError.ReadToEndAsync()
-        Dim out As String = p.StandardOutput.ReadToEnd() & err.Result
+        Dim outTask As Threading.Tasks.Task(Of String) = p.StandardOutput.ReadToEndAsync()
         If Not p.WaitForExit(60000) Then p.Kill()
+        p.WaitForExit()
+        Dim out As String = outTask.Result & err.Result
         exitCode = p.ExitCode
         Return out
     End Function
