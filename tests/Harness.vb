@@ -81,14 +81,6 @@ Public Module TestEnv
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 
-    Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
-        Dim type As Type = target.GetType()
-        While type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic) Is Nothing
-            type = type.BaseType
-        End While
-        Return type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(target)
-    End Function
-
     Public Sub Pump(ByVal ms As Integer)
         Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
         While DateTime.Now < until
@@ -147,8 +139,6 @@ Public Class DialogCloser
     Private ReadOnly answers As New Collections.Generic.Queue(Of Object)
     Private lastAnswer As Object = DialogResult.OK
     Private running As Boolean = True
-    Public OnForm As Action(Of Form)
-
     ''' <param name="answer">a DialogResult, or an Action(Of Form) that answers the dialog itself</param>
     Public Sub New(ByVal ParamArray answer() As Object)
         For Each a As Object In answer
@@ -191,6 +181,11 @@ Public Class DialogCloser
         End SyncLock
         If TypeOf a Is Action(Of Form) Then
             CType(a, Action(Of Form))(f)
+        ElseIf TypeOf f Is frmConfirm Then
+            ' Its buttons, as a person answers it: they dispose the program's default instance,
+            ' which a DialogResult alone would leave hidden and answered for the next shred.
+            Dim confirm As frmConfirm = CType(f, frmConfirm)
+            If CType(a, DialogResult) = DialogResult.OK Then confirm.cmdConfirm.PerformClick() Else confirm.cmdCancel.PerformClick()
         Else
             f.DialogResult = CType(a, DialogResult)
         End If

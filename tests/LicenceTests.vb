@@ -125,10 +125,9 @@ Public Class LicenceTests
     End Sub
 
     Private Function ShowKey() As key
-        Dim l As New loader
-        AceFileShredder.globals.AppContext.MainForm = l
         Clipboard.SetText("nothing to paste")
         Dim k As New key
+        AceFileShredder.globals.AppContext.MainForm = k
         k.Show()
         Pump(200)
         Return k
@@ -202,32 +201,30 @@ Public Class LicenceTests
         Assert.True(k.cmdVer.Enabled)
     End Sub
 
+    ''' <summary>Verify with the server's answer; returns the dialogs it showed.</summary>
+    Private Function Verify(ByVal k As key, ByVal serverAnswer As String) As String
+        Answer(serverAnswer)
+        Using closer As New DialogCloser(DialogResult.OK)
+            CallPrivate(k, "cmdVer_Click", Nothing, EventArgs.Empty)
+            Return closer.All()
+        End Using
+    End Function
+
     <Fact>
     Public Sub KeyWindowVerifyActsOnTheServersAnswer()
         Dim k As key = ShowKey()
-        AceFileShredder.globals.AppContext.MainForm = k
         Fill(k, "ABCD", "EFGH", "IJKL", "MNOP", "QRST", "UVWX")
-        Answer("STATUS: -2|DEMO: 0")
-        Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(k, "cmdVer_Click", Nothing, EventArgs.Empty)
-            Assert.Contains("Invalid Key|The key provided appears to be invalid", closer.All())
-        End Using
+        Assert.Contains("Invalid Key|The key provided appears to be invalid", Verify(k, "STATUS: -2|DEMO: 0"))
         Assert.True(k.Part1.Enabled)
         Assert.StartsWith("cmd=set&key=ABCD-EFGH-IJKL-MNOP-QRST-UVWX&", TestEnv.LastRequest)
 
-        Answer("STATUS: -1|DEMO: 0")
-        CallPrivate(k, "cmdVer_Click", Nothing, EventArgs.Empty)
+        Verify(k, "STATUS: -1|DEMO: 0")
         Assert.IsType(Of badkey)(AceFileShredder.globals.AppContext.MainForm)
         Assert.Equal("ABCD-EFGH-IJKL-MNOP-QRST-UVWX", myAppSettings.getValue("key"))
 
         k = ShowKey()
-        AceFileShredder.globals.AppContext.MainForm = k
         Fill(k, "AAAA", "BBBB", "CCCC", "DDDD", "EEEE", "FFFF")
-        Answer("STATUS: 1|DEMO: 0")
-        Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(k, "cmdVer_Click", Nothing, EventArgs.Empty)
-            Assert.Contains("Key Accepted|Thank you for registering", closer.All())
-        End Using
+        Assert.Contains("Key Accepted|Thank you for registering", Verify(k, "STATUS: 1|DEMO: 0"))
         Assert.IsType(Of frmMain)(AceFileShredder.globals.AppContext.MainForm)
         Assert.Equal("AAAA-BBBB-CCCC-DDDD-EEEE-FFFF", myAppSettings.getValue("key"))
     End Sub

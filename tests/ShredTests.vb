@@ -32,7 +32,7 @@ Public Class ShredTests
     ''' </summary>
     Private Function NewMain() As frmMain
         Dim f As New frmMain
-        Using closer As New DialogCloser(Confirm)
+        Using closer As New DialogCloser(DialogResult.OK)
             AceFileShredder.globals.AppContext.MainForm = f
             f.Show()
             Pump(1500)
@@ -51,9 +51,6 @@ Public Class ShredTests
         Directory.CreateDirectory(Path.Combine(work, New String("0"c, 87), "x"))
     End Sub
 
-    ''' <summary>Yes, as a person clicks it.</summary>
-    Private ReadOnly Confirm As New Action(Of Form)(Sub(d) CType(d, frmConfirm).cmdConfirm.PerformClick())
-
     Private Function Drop(ByVal ParamArray paths() As String) As DragEventArgs
         Return New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
     End Function
@@ -65,7 +62,7 @@ Public Class ShredTests
         Dim a As String = NewFile("a.txt", 4000)
         Dim b As String = NewFile("b.txt", 20)
         Dim maxPass As Integer
-        Using closer As New DialogCloser(Confirm)
+        Using closer As New DialogCloser(DialogResult.OK)
             CallPrivate(f, "Label1_DragDrop", f.Label1, Drop(a, b))
             WaitFor(Function()
                         maxPass = Math.Max(maxPass, TheClass.ProgressPass)
@@ -168,7 +165,7 @@ Public Class ShredTests
         NewFile("folder/top.txt", 30)
         NewFile("folder/sub/one.txt", 30)
         NewFile("folder/sub/deeper/two.txt", 30)
-        Using closer As New DialogCloser(Confirm)
+        Using closer As New DialogCloser(DialogResult.OK)
             CallPrivate(f, "Label1_DragDrop", f.Label1, Drop(folder))
             WaitFor(Function() Not Directory.Exists(folder) AndAlso f.imgChecked6.Visible)
         End Using

@@ -75,21 +75,18 @@ Public Class StartTests
 
         out = Start("STATUS: -1|DEMO: 0", code)
         Assert.Contains("badkey:", out)
-
-        ' A trial key that fails the hardware check is deleted and the program ends.
-        out = Start("STATUS: -1|DEMO: 1", code)
-        Assert.Equal(0, code)
-        Assert.Contains("Trial key not authorized", out)
-        Assert.Null(StoredKey())
     End Sub
 
-    <Fact>
-    Public Sub InvalidStoredKeyIsDeletedAndTheProgramEnds()
+    ''' <summary>An invalid key, or a trial key that fails the hardware check.</summary>
+    <Theory>
+    <InlineData("STATUS: -2|DEMO: 0", "Product Key Invalid|The provided product key is invalid")>
+    <InlineData("STATUS: -1|DEMO: 1", "Error|Trial key not authorized")>
+    Public Sub RefusedStoredKeyIsDeletedAndTheProgramEnds(ByVal answer As String, ByVal message As String)
         Dim code As Integer
         StoreKey("AAAA-BBBB-CCCC-DDDD-EEEE-FFFF")
-        Dim out As String = Start("STATUS: -2|DEMO: 0", code)
+        Dim out As String = Start(answer, code)
         Assert.Equal(0, code)
-        Assert.Contains("Product Key Invalid|The provided product key is invalid", out)
+        Assert.Contains(message, out)
         Assert.Null(StoredKey())
     End Sub
 
