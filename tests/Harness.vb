@@ -81,6 +81,11 @@ Public Module TestEnv
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 
+    ''' <summary>Files dragged from a file manager and dropped.</summary>
+    Public Function DropOf(ByVal ParamArray paths() As String) As DragEventArgs
+        Return New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+    End Function
+
     Public Sub Pump(ByVal ms As Integer)
         Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
         While DateTime.Now < until
@@ -108,7 +113,7 @@ Public Module TestEnv
     Public Function RunChild(ByRef exitCode As Integer, ByVal answer As String, ByVal env As String, ByVal ParamArray args() As String) As String
         Init()
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(dir, "Tests.exe") & """ """ & String.Join(""" """, args) & """")
+        Dim psi As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(dir, "Tests.exe")}.Concat(args).Select(Function(a) """" & a & """")))
         psi.WorkingDirectory = dir
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True : psi.RedirectStandardError = True
@@ -181,13 +186,11 @@ Public Class DialogCloser
         End SyncLock
         If TypeOf a Is Action(Of Form) Then
             CType(a, Action(Of Form))(f)
-        ElseIf TypeOf f Is frmConfirm Then
-            ' Its buttons, as a person answers it: they dispose the program's default instance,
-            ' which a DialogResult alone would leave hidden and answered for the next shred.
-            Dim confirm As frmConfirm = CType(f, frmConfirm)
-            If CType(a, DialogResult) = DialogResult.OK Then confirm.cmdConfirm.PerformClick() Else confirm.cmdCancel.PerformClick()
         Else
             f.DialogResult = CType(a, DialogResult)
+            ' The confirm dialog's own buttons also dispose the program's default instance, which
+            ' a DialogResult alone would leave hidden and answered for the next shred.
+            If TypeOf f Is frmConfirm Then CallPrivate(f, If(CType(a, DialogResult) = DialogResult.OK, "cmdConfirm_Click", "cmdCancel_Click"), f, EventArgs.Empty)
         End If
     End Sub
 
@@ -246,7 +249,7 @@ End Class
 ''' shows with its controls, and runs the program's Sub Main. Once a window other than a dialog
 ''' has been seen (and CHILD_LINGER seconds more have passed), it is printed and the child ends
 ''' with exit code 3, or, with CHILD_CLICK set, the button of that name is clicked first and the
-''' child goes on to the next window.
+''' child goes on to the next window. CHILD_DROP: paths, split by |, dropped on the main window.
 ''' </summary>
 Module Child
     Sub Main(ByVal args() As String)
@@ -261,6 +264,7 @@ Module Child
 
     Private Sub Watch()
         Dim click As String = Environment.GetEnvironmentVariable("CHILD_CLICK")
+        Dim drop As String = Environment.GetEnvironmentVariable("CHILD_DROP")
         Dim seen As New Collections.Generic.List(Of Form)
         While True
             Thread.Sleep(300)
@@ -268,10 +272,11 @@ Module Child
                 For Each f As Form In Application.OpenForms
                     If f.Visible AndAlso Not f.Modal AndAlso Not seen.Contains(f) Then
                         seen.Add(f)
+                        If drop <> "" AndAlso TypeOf f Is frmMain Then f.BeginInvoke(Sub() CallPrivate(f, "Label1_DragDrop", CType(f, frmMain).Label1, DropOf(drop.Split("|"c))))
                         Thread.Sleep(1000 * Val(Environment.GetEnvironmentVariable("CHILD_LINGER")))
                         f.Invoke(Sub() Print(f))
                         If click = "" Then Environment.Exit(3)
-                        f.Invoke(Sub() CType(f.Controls.Find(click, True)(0), Button).PerformClick())
+                        f.Invoke(Sub() CallPrivate(f.Controls.Find(click, True)(0), "OnClick", EventArgs.Empty))
                         click = ""
                         Exit For
                     End If

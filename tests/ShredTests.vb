@@ -51,10 +51,6 @@ Public Class ShredTests
         Directory.CreateDirectory(Path.Combine(work, New String("0"c, 87), "x"))
     End Sub
 
-    Private Function Drop(ByVal ParamArray paths() As String) As DragEventArgs
-        Return New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
-    End Function
-
     <Fact>
     Public Sub DroppedFilesAreConfirmedOverwrittenRenamedAndDeleted()
         Dim f As frmMain = NewMain()
@@ -63,7 +59,7 @@ Public Class ShredTests
         Dim b As String = NewFile("b.txt", 20)
         Dim maxPass As Integer
         Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, Drop(a, b))
+            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a, b))
             WaitFor(Function()
                         maxPass = Math.Max(maxPass, TheClass.ProgressPass)
                         Return f.lblStatus3.Text.EndsWith("Done.")
@@ -78,20 +74,15 @@ Public Class ShredTests
     End Sub
 
     <Fact>
-    Public Sub DroppedFilesShredWithoutConfirmWhenTurnedOffAndCancelStops()
+    Public Sub CancelStopsADroppedShredPartWay()
         Dim f As frmMain = NewMain()
-        Dim confirm As New frmConfirm
-        confirm.chkConfirm.Checked = True
-        Assert.NotEqual(0, CInt(myAppSettings.getValue("PromptConfirm")))
         f.rdoDoD.Checked = True
         Dim a As String = NewFile("dropped.bin", 100000)
-        Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {a}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
-        Using closer As New DialogCloser(DialogResult.Cancel)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, drop)
+        Using closer As New DialogCloser(DialogResult.OK)
+            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a))
             WaitFor(Function() TheClass.ProgressPass >= 2)
             CallPrivate(f, "cmdShredFiles_Click", Nothing, EventArgs.Empty)
             Pump(500)
-            Assert.Empty(closer.Seen)
         End Using
         Assert.Equal("File Shred Canceled", f.lblStatus4.Text)
         Assert.True(File.Exists(a))
@@ -101,18 +92,19 @@ Public Class ShredTests
     <Fact>
     Public Sub DoDShredsInThirteenPassesAndScrambleMovesTheDatesBack()
         Dim f As frmMain = NewMain()
-        Setting("PromptConfirm", -1)
         f.rdoDoD.Checked = True
         f.chkScramble.Checked = True
         BlockRename()
         Dim a As String = NewFile("kept.bin", 20000)
         Dim started As DateTime = DateTime.Now.AddSeconds(-1)
         Dim maxPass As Integer
-        CallPrivate(f, "Label1_DragDrop", f.Label1, New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {a}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
-        WaitFor(Function()
-                    maxPass = Math.Max(maxPass, TheClass.ProgressPass)
-                    Return f.imgChecked6.Visible
-                End Function)
+        Using closer As New DialogCloser(DialogResult.OK)
+            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a))
+            WaitFor(Function()
+                        maxPass = Math.Max(maxPass, TheClass.ProgressPass)
+                        Return f.imgChecked6.Visible
+                    End Function)
+        End Using
         Assert.Equal(13, maxPass)
         Assert.True(File.GetLastWriteTime(a) < started)
         Assert.True(File.GetCreationTime(a) < started)
@@ -144,17 +136,44 @@ Public Class ShredTests
         Assert.DoesNotContain(CByte(255), bytes)
     End Sub
 
-    <Fact>
-    Public Sub CommandLinePathsAreShredded()
-        Dim a As String = NewFile("from:command line.txt", 100)
+    ''' <summary>
+    ''' The program started in a child process with a full key, so that its own arguments are
+    ''' the only ones (the test host's hold a colon, which the main window takes for a path).
+    ''' </summary>
+    Private Function StartLicensed(ByVal env As String, ByVal ParamArray args() As String) As String
         Registry.CurrentUser.CreateSubKey(SETTINGS).SetValue("key", "AAAA-BBBB-CCCC-DDDD-EEEE-FFFF")
         Registry.CurrentUser.OpenSubKey(SETTINGS).Flush()
         TestEnv.Answers.Clear()
         TestEnv.Answer = "STATUS: 1" & vbLf & "DEMO: 0" & vbLf
         Dim code As Integer
-        Dim out As String = RunChild(code, "OK", "CHILD_LINGER=4", a)
+        Dim out As String = RunChild(code, "OK", "CHILD_LINGER=4 " & env, args)
         Assert.True(out.Contains("frmMain:"), out)
+        Return out
+    End Function
+
+    <Fact>
+    Public Sub CommandLinePathsAreShredded()
+        Dim a As String = NewFile("from:command line.txt", 100)
+        Dim out As String = StartLicensed("", a)
         Assert.False(File.Exists(a), out)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedFilesAskForConfirmUnlessTurnedOff()
+        Dim a As String = NewFile("asked.txt", 100)
+        Setting("PromptConfirm", 0)
+        Registry.CurrentUser.OpenSubKey(SETTINGS).Flush()
+        Dim out As String = StartLicensed("CHILD_DROP=" & a)
+        Assert.Contains("DIALOG ", out)
+        Assert.False(File.Exists(a), out)
+
+        Dim b As String = NewFile("not-asked.txt", 100)
+        Dim confirm As New frmConfirm
+        confirm.chkConfirm.Checked = True
+        Registry.CurrentUser.OpenSubKey(SETTINGS).Flush()
+        out = StartLicensed("CHILD_DROP=" & b)
+        Assert.DoesNotContain("DIALOG ", out)
+        Assert.False(File.Exists(b), out)
     End Sub
 
     <Fact>
@@ -166,7 +185,7 @@ Public Class ShredTests
         NewFile("folder/sub/one.txt", 30)
         NewFile("folder/sub/deeper/two.txt", 30)
         Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, Drop(folder))
+            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(folder))
             WaitFor(Function() Not Directory.Exists(folder) AndAlso f.imgChecked6.Visible)
         End Using
         Assert.Empty(Directory.GetFileSystemEntries(work))

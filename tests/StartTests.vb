@@ -102,8 +102,10 @@ Public Class StartTests
     <Fact>
     Public Sub SwitchUninstallRemovesTheRightClickEntriesAndEnds()
         Dim code As Integer
-        Registry.ClassesRoot.CreateSubKey("*\shell\WipeFile").Flush()
-        Registry.ClassesRoot.CreateSubKey("Folder\shell\WipeFile").Flush()
+        ' The keys that FileWiper.RegisterContextMenu leaves.
+        For Each registered As String In {"*\shell\WipeFile", "*\shell\Open With", "Folder\shell\WipeFile"}
+            Registry.ClassesRoot.CreateSubKey(registered).Flush()
+        Next
         TestEnv.LastRequest = ""
         Dim out As String = Start("STATUS: -4|DEMO: 0", code, "", {"/uninstall"})
         Assert.Equal(0, code)
