@@ -247,7 +247,7 @@ End Class
 ''' <summary>
 ''' The child process: watches the windows as DialogCloser does, prints each window the program
 ''' shows with its controls, and runs the program's Sub Main. Once a window other than a dialog
-''' has been seen (and CHILD_LINGER seconds more have passed), it is printed and the child ends
+''' has been shown (and CHILD_LINGER seconds more have passed), it is printed and the child ends
 ''' with exit code 3, or, with CHILD_CLICK set, the button of that name is clicked first and the
 ''' child goes on to the next window. CHILD_DROP: paths, split by |, dropped on the main window.
 ''' </summary>
@@ -270,7 +270,7 @@ Module Child
             Thread.Sleep(300)
             Try
                 For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso Not f.Modal AndAlso Not seen.Contains(f) Then
+                    If WasShown(f) AndAlso f.Visible AndAlso Not f.Modal AndAlso Not seen.Contains(f) Then
                         seen.Add(f)
                         If drop <> "" AndAlso TypeOf f Is frmMain Then f.BeginInvoke(Sub() CallPrivate(f, "Label1_DragDrop", CType(f, frmMain).Label1, DropOf(drop.Split("|"c))))
                         Thread.Sleep(1000 * Val(Environment.GetEnvironmentVariable("CHILD_LINGER")))
@@ -285,6 +285,13 @@ Module Child
             End Try
         End While
     End Sub
+
+    ''' <summary>
+    ''' Shown, after Load: a form that is only made already says it is visible (Mono's own flag).
+    ''' </summary>
+    Private Function WasShown(ByVal f As Form) As Boolean
+        Return CBool(GetType(Form).GetField("shown_raised", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+    End Function
 
     Private Sub Print(ByVal c As Control, Optional ByVal indent As String = "")
         Console.WriteLine(indent & c.Name & ": " & c.Text & If(c.Enabled, "", " [disabled]") & If(c.Visible, "", " [hidden]"))

@@ -54,7 +54,7 @@ Public Class ShredTests
     <Fact>
     Public Sub DroppedFilesAreConfirmedOverwrittenRenamedAndDeleted()
         Dim f As frmMain = NewMain()
-        Setting("PromptConfirm", 0)
+        f.chkScramble.Checked = True
         Dim a As String = NewFile("a.txt", 4000)
         Dim b As String = NewFile("b.txt", 20)
         Dim maxPass As Integer
