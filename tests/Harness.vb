@@ -176,7 +176,8 @@ Public Class DialogCloser
     End Sub
 
     Private Sub Answer(ByVal f As Form)
-        If Not f.Visible OrElse f.IsDisposed Then Return
+        ' Runs on the window's thread, as Dispose does: a closer that is done answers nothing more.
+        If Not running OrElse Not f.Visible OrElse f.IsDisposed Then Return
         Seen.Enqueue(Describe(f))
         Console.WriteLine("DIALOG " & Describe(f))
         Dim a As Object = lastAnswer
@@ -233,6 +234,9 @@ Public MustInherit Class ProgramTest
             Catch
             End Try
         Next
+        ' Their fonts and images are let go now, not all at once when the test host ends.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Dim k As RegistryKey = Registry.CurrentUser.CreateSubKey(SETTINGS)
         For Each n As String In k.GetValueNames()
             If Not saved.ContainsKey(n) Then k.DeleteValue(n)
@@ -275,7 +279,8 @@ Module Child
                         If drop <> "" AndAlso TypeOf f Is frmMain Then f.BeginInvoke(Sub() CallPrivate(f, "Label1_DragDrop", CType(f, frmMain).Label1, DropOf(drop.Split("|"c))))
                         Thread.Sleep(1000 * Val(Environment.GetEnvironmentVariable("CHILD_LINGER")))
                         f.Invoke(Sub() Print(f))
-                        If click = "" Then Environment.Exit(3)
+                        ' Ended from the window's thread: from this one, Mono was seen to stall for a minute.
+                        If click = "" Then f.Invoke(Sub() Environment.Exit(3))
                         f.Invoke(Sub() CallPrivate(f.Controls.Find(click, True)(0), "OnClick", EventArgs.Empty))
                         click = ""
                         Exit For

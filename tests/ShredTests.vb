@@ -125,11 +125,10 @@ Public Class ShredTests
                                   End Sub)
         wiper.SetSetupCallback(Sub(name)
                                End Sub)
-        wiper.SetFinishCallback(Sub()
-                                End Sub)
-        TheClass.ProgressDone = False
+        Dim finished As Boolean
+        wiper.SetFinishCallback(Sub() finished = True)
         wiper.FileFolderWipe({a}, False, 1)
-        WaitFor(Function() TheClass.ProgressDone)
+        WaitFor(Function() finished)
         TheClass.ProgressDone = False
         Dim bytes() As Byte = File.ReadAllBytes(a)
         Assert.Equal(size, bytes.Length)
@@ -172,7 +171,7 @@ Public Class ShredTests
         confirm.chkConfirm.Checked = True
         Registry.CurrentUser.OpenSubKey(SETTINGS).Flush()
         out = StartLicensed("CHILD_DROP=" & b)
-        Assert.DoesNotContain("DIALOG ", out)
+        Assert.False(out.Contains("DIALOG "), out)
         Assert.False(File.Exists(b), out)
     End Sub
 
@@ -189,6 +188,62 @@ Public Class ShredTests
             WaitFor(Function() Not Directory.Exists(folder) AndAlso f.imgChecked6.Visible)
         End Using
         Assert.Empty(Directory.GetFileSystemEntries(work))
+    End Sub
+
+    ''' <summary>
+    ''' Only ever on the small loop-mounted drive that .ci/run makes (WIPE_TEST_DRIVE).
+    ''' </summary>
+    <Fact>
+    Public Sub WipeFreeSpaceFillsTheChosenDriveThenDeletesTheFillFiles()
+        Dim drive As String = Environment.GetEnvironmentVariable("WIPE_TEST_DRIVE")
+        Assert.True(drive IsNot Nothing AndAlso drive.Length > 1, "WIPE_TEST_DRIVE must name a small loop-mounted drive: see .ci/run")
+        Dim f As frmMain = NewMain()
+        Dim before As String = f.Label1.Text
+        Using closer As New DialogCloser(DialogResult.Cancel)
+            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(before, f.Label1.Text)
+        Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
+
+        Dim choose As Action(Of Form) = Sub(dialog)
+                                            Dim w As frmWipe = CType(dialog, frmWipe)
+                                            w.DriveCombo1.SelectedItem = drive
+                                            w.btnWipeFreeSpace.PerformClick()
+                                        End Sub
+        Dim least As Long = Long.MaxValue
+        Dim watching As Boolean = True
+        Dim watcher As New Threading.Thread(Sub()
+                                                While watching
+                                                    least = Math.Min(least, New DriveInfo(drive).AvailableFreeSpace)
+                                                    Threading.Thread.Sleep(5)
+                                                End While
+                                            End Sub)
+        watcher.Start()
+        Using closer As New DialogCloser(choose)
+            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+        End Using
+        watching = False
+        watcher.Join()
+        Assert.StartsWith("All Free Disk Space On Drive " & drive & " Has Been Successfully Wiped.", f.Label1.Text)
+        Assert.True(least < 100000, "least free: " & least)
+        Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
+
+        ' Stop part-way, once the first fill file is there: the fill files made so far are deleted.
+        Dim stopper As New Threading.Thread(Sub()
+                                                While Directory.GetFiles(drive, "wipe*.dat").Length = 0
+                                                    Threading.Thread.Sleep(5)
+                                                End While
+                                                f.BeginInvoke(Sub() CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty))
+                                            End Sub)
+        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
+                                                                 stopper.Start()
+                                                                 choose(d)
+                                                             End Sub))
+            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.StartsWith("Disk Wipe Canceled On Drive " & drive, f.Label1.Text)
+        Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
+        Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
     End Sub
 
     <Fact>
@@ -219,6 +274,23 @@ Public Class ShredTests
         f.chkStartup.Checked = True
         Assert.Equal(Application.ExecutablePath, Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("AceFileShredder"))
         f.chkStartup.Checked = False
+    End Sub
+
+    <Fact>
+    Public Sub TrayMenuIsShownAndItsAboutShowsTheKeyAndVersion()
+        myAPI.ProductKey = "AAAA-BBBB-CCCC-DDDD-EEEE-FFFF"
+        Dim f As frmMain = NewMain()
+        Assert.True(AceFileShredder.globals.AppContext.appIcon.Visible)
+        Assert.Same(f.mnuTray, AceFileShredder.globals.AppContext.appIcon.ContextMenu)
+        Dim about As String = ""
+        Using closer As New DialogCloser(New Action(Of Form)(Sub(d)
+                                                                 about = CType(d, frmAbout).lblLisc.Text & "|" & CType(d, frmAbout).lblVer.Text
+                                                                 d.Close()
+                                                             End Sub))
+            f.mnuAbout.PerformClick()
+        End Using
+        Dim version As FileVersionInfo = FileVersionInfo.GetVersionInfo(GetType(frmMain).Assembly.Location)
+        Assert.EndsWith(": AAAA-BBBB-CCCC-DDDD-EEEE-FFFF|" & version.ProductName & " " & version.ProductVersion, about)
     End Sub
 
     <Fact>
