@@ -74,6 +74,34 @@ Public Class ShredTests
     End Sub
 
     <Fact>
+    Public Sub ShredFilesAndShredFoldersTakeWhatTheirDialogsPick()
+        Dim f As frmMain = NewMain()
+        Dim a As String = NewFile("picked-a.txt", 50)
+        Dim b As String = NewFile("picked-b.txt", 50)
+        Dim pickFiles As Action(Of Form) = Sub(d)
+                                               Dim field As Func(Of String, Object) = Function(n) GetType(FileDialog).GetField(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f.OpenFileDialog1)
+                                               CType(field("fileNameComboBox"), ComboBox).Text = """" & a & """ """ & b & """"
+                                               CType(field("openSaveButton"), Button).PerformClick()
+                                           End Sub
+        Using closer As New DialogCloser(pickFiles, DialogResult.OK)
+            CallPrivate(f, "cmdShredFiles_Click", f.cmdShredFiles, EventArgs.Empty)
+            WaitFor(Function() Not File.Exists(a) AndAlso Not File.Exists(b) AndAlso f.imgChecked6.Visible, 20)
+        End Using
+
+        NewFile("picked/one.txt", 50)
+        Dim folder As String = Path.Combine(work, "picked")
+        Dim pickFolder As Action(Of Form) = Sub(d)
+                                                GetType(FolderBrowserDialog).GetField("selectedPath", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f.FolderBrowserDialog1, folder)
+                                                d.DialogResult = DialogResult.OK
+                                            End Sub
+        Using closer As New DialogCloser(pickFolder, DialogResult.OK)
+            CallPrivate(f, "cmdShredFolders_Click", f.cmdShredFolders, EventArgs.Empty)
+            WaitFor(Function() Not Directory.Exists(folder) AndAlso f.imgChecked6.Visible, 20)
+        End Using
+        Assert.Empty(Directory.GetFileSystemEntries(work))
+    End Sub
+
+    <Fact>
     Public Sub CancelStopsADroppedShredPartWay()
         Dim f As frmMain = NewMain()
         f.rdoDoD.Checked = True
@@ -215,7 +243,7 @@ Public Class ShredTests
         Dim watcher As New Threading.Thread(Sub()
                                                 While watching
                                                     least = Math.Min(least, New DriveInfo(drive).AvailableFreeSpace)
-                                                    Threading.Thread.Sleep(5)
+                                                    Threading.Thread.Sleep(1)
                                                 End While
                                             End Sub)
         watcher.Start()
@@ -225,7 +253,8 @@ Public Class ShredTests
         watching = False
         watcher.Join()
         Assert.StartsWith("All Free Disk Space On Drive " & drive & " Has Been Successfully Wiped.", f.Label1.Text)
-        Assert.True(least < 100000, "least free: " & least)
+        ' The mark is checked before each fill file: seen at most one 10,000-byte file above it.
+        Assert.True(least < 110000, "least free: " & least)
         Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
 
         ' Stop part-way, once the first fill file is there: the fill files made so far are deleted.
