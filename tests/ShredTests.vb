@@ -224,7 +224,8 @@ Public Class ShredTests
     <Fact>
     Public Sub WipeFreeSpaceFillsTheChosenDriveThenDeletesTheFillFiles()
         Dim drive As String = Environment.GetEnvironmentVariable("WIPE_TEST_DRIVE")
-        Assert.True(drive IsNot Nothing AndAlso drive.Length > 1, "WIPE_TEST_DRIVE must name a small loop-mounted drive: see .ci/run")
+        Assert.True(drive IsNot Nothing AndAlso drive.Length > 1 AndAlso New DriveInfo(drive).Name.TrimEnd("/"c) = drive.TrimEnd("/"c) AndAlso New DriveInfo(drive).TotalSize < 64000000,
+                    "WIPE_TEST_DRIVE must name a small loop-mounted drive of its own: see .ci/run")
         Dim f As frmMain = NewMain()
         Dim before As String = f.Label1.Text
         Using closer As New DialogCloser(DialogResult.Cancel)
