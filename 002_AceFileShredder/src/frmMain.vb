@@ -255,15 +255,14 @@ Public Class frmMain
 
     ''' <summary>
     ''' The wiper's progress is only stored in TheClass here. tmrProgress reads it every 250 ms and
-    ''' updates the labels and the bar.
+    ''' updates the labels and the bar. This runs on the wiper's thread, so it leaves the window's
+    ''' timer alone: DoWipe starts it, and a Cancel that stops it is not undone from here.
     ''' </summary>
     Private Sub ProgressCallback(ByVal percent As Double, ByVal file As String, ByVal pass As Integer)
         Dim ppercent As Integer
         ' Convert.ToInt32 rounds to the nearest whole number, so 99.6 becomes 100. A file counts
         ' as done once its percent reaches 100.
         ppercent = Convert.ToInt32(percent)
-        ' PROGRESS BAR
-        If ppercent < 100 Then tmrProgress.Enabled = True
         TheClass.ProgressPercent = ppercent
         TheClass.ProgressFile = file
         TheClass.ProgressPass = pass
