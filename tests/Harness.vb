@@ -234,9 +234,6 @@ Public MustInherit Class ProgramTest
             Catch
             End Try
         Next
-        ' Their fonts and images are let go now, not all at once when the test host ends.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
         Dim k As RegistryKey = Registry.CurrentUser.CreateSubKey(SETTINGS)
         For Each n As String In k.GetValueNames()
             If Not saved.ContainsKey(n) Then k.DeleteValue(n)
