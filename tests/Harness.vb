@@ -81,6 +81,13 @@ Public Module TestEnv
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 
+    ''' <summary>
+    ''' Shown, after Load: a form that is only made already says it is visible (Mono's own flag).
+    ''' </summary>
+    Public Function WasShown(ByVal f As Form) As Boolean
+        Return CBool(GetType(Form).GetField("shown_raised", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+    End Function
+
     ''' <summary>Files dragged from a file manager and dropped.</summary>
     Public Function DropOf(ByVal ParamArray paths() As String) As DragEventArgs
         Return New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
@@ -177,7 +184,9 @@ Public Class DialogCloser
 
     Private Sub Answer(ByVal f As Form)
         ' Runs on the window's thread, as Dispose does: a closer that is done answers nothing more.
-        If Not running OrElse Not f.Visible OrElse f.IsDisposed Then Return
+        ' Mono also runs it from inside ShowDialog before the dialog is shown, and an answer then
+        ' disposes the dialog under ShowDialog (seen: ObjectDisposedException): wait until shown.
+        If Not running OrElse Not f.Visible OrElse f.IsDisposed OrElse Not WasShown(f) Then Return
         Seen.Enqueue(Describe(f))
         Console.WriteLine("DIALOG " & Describe(f))
         Dim a As Object = lastAnswer
@@ -287,13 +296,6 @@ Module Child
             End Try
         End While
     End Sub
-
-    ''' <summary>
-    ''' Shown, after Load: a form that is only made already says it is visible (Mono's own flag).
-    ''' </summary>
-    Private Function WasShown(ByVal f As Form) As Boolean
-        Return CBool(GetType(Form).GetField("shown_raised", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
-    End Function
 
     Private Sub Print(ByVal c As Control, Optional ByVal indent As String = "")
         Console.WriteLine(indent & c.Name & ": " & c.Text & If(c.Enabled, "", " [disabled]") & If(c.Visible, "", " [hidden]"))
