@@ -196,11 +196,11 @@ Public Class DialogCloser
         End SyncLock
         If TypeOf a Is Action(Of Form) Then
             CType(a, Action(Of Form))(f)
+        ElseIf TypeOf f Is frmConfirm Then
+            ' The confirm dialog is answered with its own buttons alone, as a person would.
+            CallPrivate(If(CType(a, DialogResult) = DialogResult.OK, CType(f, frmConfirm).cmdConfirm, CType(f, frmConfirm).cmdCancel), "OnClick", EventArgs.Empty)
         Else
             f.DialogResult = CType(a, DialogResult)
-            ' The confirm dialog's own buttons also dispose the program's default instance, which
-            ' a DialogResult alone would leave hidden and answered for the next shred.
-            If TypeOf f Is frmConfirm Then CallPrivate(f, If(CType(a, DialogResult) = DialogResult.OK, "cmdConfirm_Click", "cmdCancel_Click"), f, EventArgs.Empty)
         End If
     End Sub
 

@@ -167,6 +167,10 @@ Public Class LicenceTests
     <Fact>
     Public Sub KeyWindowSpreadsAPastedKeyOverTheBoxes()
         Dim k As key = ShowKey()
+        ' Activated with an empty clipboard, the window leaves the boxes as they are.
+        Clipboard.Clear()
+        CallPrivate(k, "OnActivated", EventArgs.Empty)
+        Assert.All({k.Part1, k.Part2, k.Part3, k.Part4, k.Part5, k.Part6}, Sub(b) Assert.Equal("", b.Text))
         Dim paste As New TextBoxPaste(k.Part3)
         Dim groups As GroupCollection = Nothing
         AddHandler paste.OnPasteKey, Sub(g) groups = g
@@ -195,7 +199,7 @@ Public Class LicenceTests
 
         ' A key on the clipboard fills all six boxes when the window is activated.
         Clipboard.SetText("Your key: 1111-2222-3333-4444-5555-6666.")
-        CallPrivate(k, "key_Activated", k, EventArgs.Empty)
+        CallPrivate(k, "OnActivated", EventArgs.Empty)
         Assert.Equal("1111", k.Part1.Text)
         Assert.Equal("6666", k.Part6.Text)
         Assert.True(k.cmdVer.Enabled)

@@ -69,6 +69,7 @@ Public Class ShredTests
         Assert.False(File.Exists(b))
         Assert.Empty(Directory.GetFileSystemEntries(work))
         Assert.Equal(1, maxPass)
+        Assert.True(f.Enabled)
         Assert.Equal("Shredding File ""b.txt""... Done.", f.lblStatus3.Text)
         Assert.Equal("Randomizing File Properies, Date, and Time...", f.lblStatus4.Text)
     End Sub
@@ -228,10 +229,11 @@ Public Class ShredTests
                     "WIPE_TEST_DRIVE must name a small loop-mounted drive of its own: see .ci/run")
         Dim f As frmMain = NewMain()
         Dim before As String = f.Label1.Text
-        Using closer As New DialogCloser(DialogResult.Cancel)
+        Using closer As New DialogCloser(New Action(Of Form)(Sub(d) CType(d, frmWipe).btnWipeFreeSpace.PerformClick()))
             CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal(before, f.Label1.Text)
+        Assert.True(f.Enabled)
         Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
 
         Dim choose As Action(Of Form) = Sub(dialog)
@@ -254,6 +256,7 @@ Public Class ShredTests
         watching = False
         watcher.Join()
         Assert.StartsWith("All Free Disk Space On Drive " & drive & " Has Been Successfully Wiped.", f.Label1.Text)
+        Assert.True(f.Enabled)
         ' The mark is checked before each fill file: seen at most one 10,000-byte file above it.
         Assert.True(least < 110000, "least free: " & least)
         Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))

@@ -100,6 +100,7 @@ Public Class frmConfirm
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ConfirmResponse = "no"
+        Me.DialogResult = Windows.Forms.DialogResult.No
         Dim args() = System.Environment.GetCommandLineArgs()
         ' A shell launch exists only for this prompt, so cancelling quits the whole application.
         If args.Length >= 2 Then
@@ -112,6 +113,8 @@ Public Class frmConfirm
 
     Private Sub cmdConfirm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConfirm.Click
         ConfirmResponse = "yes"
+        ' Set before Dispose, so ShowDialog ends the way that enables the window that opened it.
+        Me.DialogResult = Windows.Forms.DialogResult.Yes
         Me.Dispose()
     End Sub
 

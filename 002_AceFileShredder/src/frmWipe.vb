@@ -11,6 +11,8 @@ Public Class frmWipe
 
         ' With no drive selected, CStr gives Nothing and DriveLetter is set to Nothing.
         globals.DriveLetter = CStr(Me.DriveCombo1.SelectedItem)
+        ' Set before Dispose, so ShowDialog ends the way that enables the window that opened it.
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Dispose()
     End Sub
 End Class

@@ -151,7 +151,8 @@ Public Class key
     Private Sub key_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' This runs on every activation, so returning to the window with a key on the clipboard
         ' overwrites whatever is in the six fields.
-        If Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then
+        ' An empty clipboard may give no data object at all.
+        If Clipboard.GetDataObject IsNot Nothing AndAlso Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then
             Dim str As String = CType(Clipboard.GetDataObject.GetData(DataFormats.Text), String)
             ' Each dash may be absent or repeated, so an unbroken 24-character run also matches.
             ' \w also admits lowercase letters and underscores, which the typing filter would not
