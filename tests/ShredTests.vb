@@ -72,6 +72,16 @@ Public Class ShredTests
         Assert.True(f.Enabled)
         Assert.Equal("Shredding File ""b.txt""... Done.", f.lblStatus3.Text)
         Assert.Equal("Randomizing File Properies, Date, and Time...", f.lblStatus4.Text)
+
+        ' A file that is in use is left as it is; the files after it are still shredded.
+        Dim locked As String = NewFile("locked.txt", 100)
+        Dim after As String = NewFile("after.txt", 100)
+        Using lock As New FileStream(locked, FileMode.Open, FileAccess.Read, FileShare.None), closer As New DialogCloser(DialogResult.OK)
+            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(locked, after))
+            WaitFor(Function() f.imgChecked6.Visible, 20)
+        End Using
+        Assert.False(File.Exists(after))
+        Assert.Equal(Enumerable.Repeat(CByte(255), 100), File.ReadAllBytes(locked))
     End Sub
 
     <Fact>
@@ -84,10 +94,16 @@ Public Class ShredTests
                                                CType(field("fileNameComboBox"), ComboBox).Text = """" & a & """ """ & b & """"
                                                CType(field("openSaveButton"), Button).PerformClick()
                                            End Sub
+        Dim cancelShown As Boolean
         Using closer As New DialogCloser(pickFiles, DialogResult.OK)
             CallPrivate(f, "cmdShredFiles_Click", f.cmdShredFiles, EventArgs.Empty)
-            WaitFor(Function() Not File.Exists(a) AndAlso Not File.Exists(b) AndAlso f.imgChecked6.Visible, 20)
+            WaitFor(Function()
+                        cancelShown = cancelShown OrElse (f.cmdShredFiles.Text = "Cancel File Shred" AndAlso Not f.cmdShredFolders.Enabled)
+                        Return Not File.Exists(a) AndAlso Not File.Exists(b) AndAlso f.imgChecked6.Visible
+                    End Function, 20)
         End Using
+        Assert.True(cancelShown)
+        Assert.Equal("&Shred Files...", f.cmdShredFiles.Text)
 
         NewFile("picked/one.txt", 50)
         Dim folder As String = Path.Combine(work, "picked")
@@ -107,8 +123,9 @@ Public Class ShredTests
         Dim f As frmMain = NewMain()
         f.rdoDoD.Checked = True
         Dim a As String = NewFile("dropped.bin", 100000)
+        Dim b As String = NewFile("dropped-next.bin", 100)
         Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a))
+            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a, b))
             WaitFor(Function() TheClass.ProgressPass >= 2)
             CallPrivate(f, "cmdShredFiles_Click", Nothing, EventArgs.Empty)
             Pump(500)
@@ -116,6 +133,8 @@ Public Class ShredTests
         Assert.Equal("File Shred Canceled", f.lblStatus4.Text)
         Assert.True(File.Exists(a))
         Assert.DoesNotContain(CByte(255), File.ReadAllBytes(a).Take(8))
+        WaitFor(Function() TheClass.ProgressDone)
+        Assert.Equal(Enumerable.Repeat(CByte(255), 100), File.ReadAllBytes(b))
     End Sub
 
     <Fact>
@@ -277,6 +296,41 @@ Public Class ShredTests
         Assert.StartsWith("Disk Wipe Canceled On Drive " & drive, f.Label1.Text)
         Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
         Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
+
+        ' A fill file that can't be made (the drive has inodes for three more files only) ends the
+        ' wipe: the error is shown and the fill files made so far are deleted.
+        Dim filler As String = Path.Combine(drive, "filler")
+        Directory.CreateDirectory(filler)
+        Dim n As Integer
+        Try
+            Do
+                File.Create(Path.Combine(filler, CStr(n))).Dispose()
+                n += 1
+            Loop
+        Catch ex As IOException
+        End Try
+        For i As Integer = 1 To 3
+            File.Delete(Path.Combine(filler, CStr(n - i)))
+        Next
+        Dim seen As String
+        Using closer As New DialogCloser(choose, DialogResult.OK)
+            CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
+            seen = closer.All()
+        End Using
+        Directory.Delete(filler, True)
+        Assert.Contains("Disk Wipe Failed|", seen)
+        Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
+        Assert.Equal(0, f.pbBar.Value)
+    End Sub
+
+    <Fact>
+    Public Sub ConfirmShredDialogAnswersWithItsButtons()
+        For Each answer As DialogResult In {DialogResult.OK, DialogResult.Cancel}
+            ' A button that does nothing is followed by Abort, so the dialog still ends.
+            Using d As New Dialog1, closer As New DialogCloser(New Action(Of Form)(Sub(f) CallPrivate(If(answer = DialogResult.OK, CType(f, Dialog1).cmdHide, CType(f, Dialog1).FsButton1), "OnClick", EventArgs.Empty)), DialogResult.Abort)
+                Assert.Equal(answer, d.ShowDialog())
+            End Using
+        Next
     End Sub
 
     <Fact>

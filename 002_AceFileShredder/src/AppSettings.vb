@@ -87,6 +87,7 @@ Public Class AppSettings
             Else
                 Dim arrSubKeyNames As String()
                 arrSubKeyNames = objRegSubKey.GetValueNames()
+                objRegSubKey.Close()
                 Return Array.IndexOf(arrSubKeyNames, KEY_NAME) >= 0
             End If
         Catch exp As IO.IOException

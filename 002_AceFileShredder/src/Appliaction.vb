@@ -36,6 +36,7 @@ Module globals
 
     Private Declare Function WaitForSingleObject Lib "kernel32" Alias "WaitForSingleObject" (ByVal hHandle As IntPtr, ByVal dwMilliseconds As Long) As Long
     Private Declare Function FindWindow Lib "user32.dll" Alias "FindWindowA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpClassName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpWindowName As String) As IntPtr
+    Private Declare Function GetWindowThreadProcessId Lib "user32.dll" (ByVal hwnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
     Private Declare Function PostMessage Lib "user32.dll" Alias "PostMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
     Public Declare Function SendMessage Lib "user32.dll" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
@@ -58,8 +59,12 @@ Module globals
             If ExecHwnd.Equals(IntPtr.Zero) Then End
 
             'kill the application if closing via broadcast messages fails and instead takes over 9 seconds
+            ' The wait is on the process that owns the window: a window handle is not waitable.
+            Dim ownerId As Integer
+            GetWindowThreadProcessId(ExecHwnd, ownerId)
+            pro = Process.GetProcessById(ownerId)
             PostMessage(ExecHwnd, WM_CLOSE, 0, 0)
-            winhndle = WaitForSingleObject(ExecHwnd, 9000)
+            winhndle = WaitForSingleObject(pro.Handle, 9000)
 
 
             ' Every other process with this executable's name is then killed, whether or not

@@ -37,6 +37,8 @@ Public Class FileWiper
     ''' </summary>
     ''' <param name="folder">a folder to delete</param>
     Private Sub WipeFolder(ByVal folder As String, Optional ByVal chgCreationDate As Boolean = False, Optional ByVal passes As Integer = 1)
+        ' After a cancel no further folder is renamed or deleted.
+        If TheClass.ProgressCancel Then Exit Sub
 
         ' shuffle name of folder
         Dim dir2 As New System.IO.DirectoryInfo(folder)
@@ -53,8 +55,6 @@ Public Class FileWiper
 
         ' delete it
         dir2.Delete(True)
-        ' finished this folder
-        cbFinish.Invoke()
         Return
     End Sub
 
@@ -92,21 +92,21 @@ Public Class FileWiper
     Private Sub WipeFilesThread()
 
 
-        ' Stays False until every item is handled, or until an exception ends the loop.
+        ' Stays False until every item is handled. A cancel from the last run is cleared.
         TheClass.ProgressDone = False
+        TheClass.ProgressCancel = False
         Dim rnd As New Random
         Dim x As Integer
         Dim file As String
 
-        ' Any exception ends the remaining items, but execution still reaches ProgressDone = True
-        ' and the finish callback.
-        Try
-            For x = 0 To sFiles.Length - 1
+        ' An item that fails, such as a locked file, is left as it is and the rest are still
+        ' handled before ProgressDone = True and the finish callback.
+        For x = 0 To sFiles.Length - 1
+            Try
                 file = sFiles(x)
 
 
                 cbProgress.Invoke(0, file, 1)
-                frmMain.tmrProgress.Enabled = True
 
                 cbSetup.Invoke(file)
                 'OK, actually delete the selected files.  
@@ -131,10 +131,10 @@ Public Class FileWiper
                     End If
 
                 End If
-            Next
-        Catch ex As System.Exception
+            Catch ex As System.Exception
 
-        End Try
+            End Try
+        Next
         TheClass.ProgressPercent = 100
         TheClass.ProgressDone = True
         cbFinish.Invoke()
@@ -298,6 +298,8 @@ Public Class FileWiper
 
         Const INTWIPE_CHUNCK As Integer = 7
 
+        ' After a cancel no further file is touched.
+        If TheClass.ProgressCancel Then Exit Sub
         'go through and overwrite the file(s)
         For i = 1 To iPasses
             'Open the file for writing
@@ -344,7 +346,6 @@ Public Class FileWiper
                 If TheClass.ProgressCancel = True Then
                     fw.Flush()
                     fw.Close()
-                    TheClass.ProgressCancel = False
                     Exit Sub
                 End If
 

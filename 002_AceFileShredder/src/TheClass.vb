@@ -6,7 +6,8 @@ Public Class TheClass
     Public Shared ProgressFile As String
     Public Shared ProgressPass As Integer
     ''' <summary>
-    ''' Set by the UI, checked after every chunk, and reset by the wiper.
+    ''' Set by the UI, checked before each file or folder and after every chunk, and reset by the
+    ''' wiper when it starts.
     ''' </summary>
     Public Shared ProgressCancel As Boolean
 

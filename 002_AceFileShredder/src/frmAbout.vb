@@ -43,8 +43,10 @@ Public Class frmAbout
             ' 145.5. Paint errors are swallowed.
             e.Graphics.DrawImage(Resources.GetImage("appicon"), New Point(21 * scaleX, 25 * scaleY))
 
-            e.Graphics.DrawLine(New Pen(Color.DarkGray, 1), CSng(97 * scaleX), CSng(75 * scaleY), CSng(351 * scaleX), CSng(75 * scaleY))
-            e.Graphics.DrawLine(New Pen(Color.FromArgb(128, 0, 0, 0), 1), CSng(98 * scaleX), CSng(76 * scaleY), CSng(352 * scaleX), CSng(76 * scaleY))
+            Using linePen As New Pen(Color.DarkGray, 1), shadowPen As New Pen(Color.FromArgb(128, 0, 0, 0), 1)
+                e.Graphics.DrawLine(linePen, CSng(97 * scaleX), CSng(75 * scaleY), CSng(351 * scaleX), CSng(75 * scaleY))
+                e.Graphics.DrawLine(shadowPen, CSng(98 * scaleX), CSng(76 * scaleY), CSng(352 * scaleX), CSng(76 * scaleY))
+            End Using
         Catch
         End Try
     End Sub

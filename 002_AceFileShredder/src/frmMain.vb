@@ -459,6 +459,8 @@ Public Class frmMain
         Else
             btnWipeFreeSpace.Text = "Wipe Free Disk Space..."
             rdoQuick.Enabled = True : rdoDoD.Enabled = True
+            ' The running wipe sees the idle caption after its current chunk and stops there.
+            Exit Sub
         End If
 
         Dim fs As Scripting.FileSystemObject
@@ -472,6 +474,7 @@ Public Class frmMain
         Dim chunkSize As Integer
         Dim pDrive As String
         Dim percDone As Double
+        Dim files(10000) As String
 
         maxChunkSize = 10000
         pDrive = DriveLetter
@@ -488,7 +491,6 @@ Public Class frmMain
             End If
 
             Dim rnd As New Random
-            Dim files(10000) As String
             Dim Count As Double = 0
 
             ' New fill files keep being created until less than 100,000 bytes of free space are
@@ -500,7 +502,7 @@ Public Class frmMain
                 ' 100,000,000. The name is kept in files(), which has 10,001 slots, so the cleanup
                 ' loops can find the file again.
                 files(Count) = "wipe908172091872389872368927364" & rnd.Next(100000000) & ".dat"
-                Dim fStream As New System.IO.FileStream(DriveLetter & files(Count), IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
+                Using fStream As New System.IO.FileStream(DriveLetter & files(Count), IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
 
                 fStream.Seek(0, IO.SeekOrigin.Begin)
 
@@ -571,6 +573,7 @@ Public Class frmMain
                 Next
 
                 fStream.Close()
+                End Using
                 Count += 1
             Loop
 
@@ -587,10 +590,17 @@ Public Class frmMain
             Label1.Text = "All Free Disk Space On Drive " & DriveLetter & " Has Been Successfully Wiped." & ControlChars.NewLine & lastFreeD & " bytes wiped, total disk size " & freeD & " bytes"
             pbBar.Value = 0
         Catch ex As Exception
-
+            ' A failed create or write ends the wipe: the fill files made so far are deleted, and
+            ' the error is shown.
+            For Each fillFile As String In files
+                If InStr(fillFile, "wipe9081720918") <> 0 Then SafeKill(pDrive & fillFile)
+            Next
+            pbBar.Value = 0
+            Label1.Text = "Disk Wipe Failed On Drive " & DriveLetter
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Disk Wipe Failed")
         End Try
-        ' This is reached after a finished wipe or after any exception that was swallowed above.
-        ' Either way the shred controls are re-enabled and the idle caption is restored.
+        ' This is reached after a finished wipe or after a failed one. Either way the shred
+        ' controls are re-enabled and the idle caption is restored.
         cmdShredFiles.Enabled = True
         cmdShredFolders.Enabled = True
         rdoQuick.Enabled = True : rdoDoD.Enabled = True
@@ -714,7 +724,6 @@ Public Class frmMain
         Dim FileName As String ' Local variable to store the name of each selected file.
         Dim SelItems As Integer = 0
         Dim SelectedFiles() As String
-        ClearLabels()
 
         OpenFileDialog1.Multiselect = True
         OpenFileDialog1.Title = "Please Select Files or Folders for Secure Shredding"
@@ -735,10 +744,12 @@ Public Class frmMain
                 SelItems = SelItems + 1
             Next FileName
             DoWipe(SelectedFiles)
+        Else
+            ' Nothing picked: back to idle. A shred keeps the cancel caption until it ends.
+            btnWipeFreeSpace.Enabled = True
+            cmdShredFolders.Enabled = True
+            cmdShredFiles.Text = "&Shred Files..."
         End If
-        btnWipeFreeSpace.Enabled = True
-        cmdShredFolders.Enabled = True
-        cmdShredFiles.Text = "&Shred Files..."
     End Sub
 
     ''' <summary>

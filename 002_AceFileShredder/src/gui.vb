@@ -6,7 +6,9 @@ Module gui
         Dim surface As Bitmap = New Bitmap(width, height)
         Dim drawingSurface As Graphics = Graphics.FromImage(surface)
         Try
-            drawingSurface.FillRectangle(New LinearGradientBrush(New Rectangle(0, 0, width, height), ColorTranslator.FromHtml("#bdbdbd"), ColorTranslator.FromHtml("#f1f1f1"), 135.0F), New Rectangle(0, 0, width, height))
+            Using brush As New LinearGradientBrush(New Rectangle(0, 0, width, height), ColorTranslator.FromHtml("#bdbdbd"), ColorTranslator.FromHtml("#f1f1f1"), 135.0F)
+                drawingSurface.FillRectangle(brush, New Rectangle(0, 0, width, height))
+            End Using
         Catch ex As InvalidOperationException
             ' Do Nothing
         End Try
@@ -34,11 +36,14 @@ Module gui
         Catch ex As InvalidOperationException
             ' Do Nothing
         End Try
+        brush.Dispose()
 
         drawingSurface.DrawImage(Resources.GetImage("cap"), 0, 0)
 
-        drawingSurface.DrawLine(New Pen(ColorTranslator.FromHtml("#8e8e8e"), 1), 0, height - 2, width, height - 2)
-        drawingSurface.DrawLine(New Pen(ColorTranslator.FromHtml("#c6c6c6"), 1), 0, height - 1, width, height - 1)
+        Using darkPen As New Pen(ColorTranslator.FromHtml("#8e8e8e"), 1), lightPen As New Pen(ColorTranslator.FromHtml("#c6c6c6"), 1)
+            drawingSurface.DrawLine(darkPen, 0, height - 2, width, height - 2)
+            drawingSurface.DrawLine(lightPen, 0, height - 1, width, height - 1)
+        End Using
         drawingSurface.Dispose()
         Return surface
     End Function
