@@ -51,8 +51,6 @@ Module globals
             ' Find executation and close
             Dim pro As Process
             Dim ExecHwnd As IntPtr
-            Dim winhndle As Long
-            Const cnWinNT As Long = 16
 
             ExecHwnd = FindWindow(vbNullString, System.Reflection.Assembly.GetExecutingAssembly.GetName.Name)
 
@@ -64,7 +62,7 @@ Module globals
             GetWindowThreadProcessId(ExecHwnd, ownerId)
             pro = Process.GetProcessById(ownerId)
             PostMessage(ExecHwnd, WM_CLOSE, 0, 0)
-            winhndle = WaitForSingleObject(pro.Handle, 9000)
+            WaitForSingleObject(pro.Handle, 9000)
 
 
             ' Every other process with this executable's name is then killed, whether or not
@@ -95,7 +93,7 @@ Module globals
         If PrevInstance() Then
             Dim rEcipients As Integer = BSM_APPLICATIONS 'Here, if you want to notify all applications, only currently running applications are notified. If a new application is launched after the BroadcastSystemMessage is processed, the new application does not receive the message. However, you can also send the message to all Windows but restricted to a group, like (BSM_ALLCOMPONENTS | BSM_ALLDESKTOPS) for instance
             Dim fLag As Integer = BSF_POSTMESSAGE Or BSF_IGNORECURRENTTASK
-            Dim Retval As Integer = BroadcastSystemMessage(fLag, rEcipients, MessageId, 0, 0)
+            BroadcastSystemMessage(fLag, rEcipients, MessageId, 0, 0)
             End
         End If
 

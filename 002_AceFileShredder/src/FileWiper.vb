@@ -95,7 +95,6 @@ Public Class FileWiper
         ' Stays False until every item is handled. A cancel from the last run is cleared.
         TheClass.ProgressDone = False
         TheClass.ProgressCancel = False
-        Dim rnd As New Random
         Dim x As Integer
         Dim file As String
 
@@ -273,10 +272,8 @@ Public Class FileWiper
         Dim fw As System.IO.FileStream
         Dim fi As System.IO.FileInfo
 
-        Dim thisFileName As String
         Dim FS As Double
         Dim oldParent As String
-        Dim DateTemp As Date
 
         'random data stream generator
         Dim rnd As New Random

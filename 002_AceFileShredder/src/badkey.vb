@@ -41,7 +41,7 @@ Public Class badkey
 
         Label1.Text = globals.Resources.GetString("BAD_KEY")
 
-        BackgroundImage = CType(gui.frmBackground(Me.Width, Me.Height), Image)
+        BackgroundImage = gui.frmBackground(Me.Width, Me.Height)
     End Sub
 
     Private Sub badkey_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint

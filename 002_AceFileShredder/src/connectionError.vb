@@ -23,7 +23,7 @@ Public Class connectionError
         gui.adjustforDPI(Me, 0, 0)
 
         ' Made from the current Width and Height, so it follows the DPI adjustment.
-        BackgroundImage = CType(gui.frmBackground(Me.Width, Me.Height), Image)
+        BackgroundImage = gui.frmBackground(Me.Width, Me.Height)
     End Sub
 
     Private Sub connectionError_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint

@@ -57,8 +57,7 @@ Public Class frmConfirm
         If args.Length >= 2 Then
             chkConfirm.Visible = False
         End If
-        Dim f As System.Windows.Forms.Form = Me
-        adjustforDPI(f, 0, 0)
+        adjustforDPI(Me, 0, 0)
 
     End Sub
 

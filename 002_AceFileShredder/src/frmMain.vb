@@ -169,10 +169,7 @@ Public Class frmMain
     End Sub
 
     Private Sub lblCap_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblCap.Paint
-        Dim graphics As Graphics = e.Graphics
-        Dim titleBar As Bitmap = gui.captionBar(Me.Width, lblCap.Height)
-        Dim titleBarRect As New RectangleF(0, 0, Me.Width, lblCap.Height)
-        graphics.DrawImage(CType(titleBar, Image), titleBarRect)
+        e.Graphics.DrawImage(gui.captionBar(Me.Width, lblCap.Height), New RectangleF(0, 0, Me.Width, lblCap.Height))
     End Sub
 
     Private Sub lblCap_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblCap.MouseDown
@@ -259,11 +256,9 @@ Public Class frmMain
     ''' timer alone: DoWipe starts it, and a Cancel that stops it is not undone from here.
     ''' </summary>
     Private Sub ProgressCallback(ByVal percent As Double, ByVal file As String, ByVal pass As Integer)
-        Dim ppercent As Integer
         ' Convert.ToInt32 rounds to the nearest whole number, so 99.6 becomes 100. A file counts
         ' as done once its percent reaches 100.
-        ppercent = Convert.ToInt32(percent)
-        TheClass.ProgressPercent = ppercent
+        TheClass.ProgressPercent = Convert.ToInt32(percent)
         TheClass.ProgressFile = file
         TheClass.ProgressPass = pass
     End Sub
@@ -335,8 +330,7 @@ Public Class frmMain
         imgChecked2.Visible = True
 
 
-        If chkScramble.Checked = True Then scramble = True
-        If chkScramble.Checked = False Then scramble = False
+        scramble = chkScramble.Checked
 
         Label1.Text = ""
         If _DoD = True Then
@@ -471,7 +465,6 @@ Public Class frmMain
         fs = New Scripting.FileSystemObject
 
         Dim maxChunkSize As Integer
-        Dim chunkSize As Integer
         Dim pDrive As String
         Dim percDone As Double
         Dim files(10000) As String
@@ -609,8 +602,6 @@ Public Class frmMain
 
     Private Sub cmdShredFolders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShredFolders.Click
         Dim res As System.Windows.Forms.DialogResult
-        Dim FileName As String ' Local variable to store the name of each selected file.
-        Dim SelItems As Integer = 0
         Dim SelectedFiles() As String
 
         ClearLabels()
