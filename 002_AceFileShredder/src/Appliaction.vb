@@ -91,9 +91,9 @@ Module globals
         ' A second copy hands over to the running one by broadcasting MessageId and then exits.
         ' BSF_IGNORECURRENTTASK keeps this process from receiving its own broadcast.
         If PrevInstance() Then
-            Dim rEcipients As Integer = BSM_APPLICATIONS 'Here, if you want to notify all applications, only currently running applications are notified. If a new application is launched after the BroadcastSystemMessage is processed, the new application does not receive the message. However, you can also send the message to all Windows but restricted to a group, like (BSM_ALLCOMPONENTS | BSM_ALLDESKTOPS) for instance
-            Dim fLag As Integer = BSF_POSTMESSAGE Or BSF_IGNORECURRENTTASK
-            BroadcastSystemMessage(fLag, rEcipients, MessageId, 0, 0)
+            Dim recipients As Integer = BSM_APPLICATIONS 'Here, if you want to notify all applications, only currently running applications are notified. If a new application is launched after the BroadcastSystemMessage is processed, the new application does not receive the message. However, you can also send the message to all Windows but restricted to a group, like (BSM_ALLCOMPONENTS | BSM_ALLDESKTOPS) for instance
+            Dim flags As Integer = BSF_POSTMESSAGE Or BSF_IGNORECURRENTTASK
+            BroadcastSystemMessage(flags, recipients, MessageId, 0, 0)
             End
         End If
 
@@ -400,13 +400,13 @@ Public Class MyAppContext
     '----------------------------------
 
     Public Sub SwitchTo(ByVal NewForm As System.Windows.Forms.Form, Optional ByVal forceVis As Boolean = False)
-        Dim hForm = MainForm
+        Dim oldForm = MainForm
         ' The new form becomes MainForm before the old one closes. Closing the current MainForm
         ' would otherwise end the message loop.
         MainForm = NewForm
-        hForm.Visible() = False
+        oldForm.Visible = False
         NewForm.Show()
-        hForm.Close()
+        oldForm.Close()
         ' forceVis brings the new form back from hidden or minimized.
         If forceVis Then
             MainForm.Visible = True

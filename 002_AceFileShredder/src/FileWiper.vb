@@ -272,7 +272,7 @@ Public Class FileWiper
         Dim fw As System.IO.FileStream
         Dim fi As System.IO.FileInfo
 
-        Dim FS As Double
+        Dim randomNumber As Double
         Dim oldParent As String
 
         'random data stream generator
@@ -293,7 +293,7 @@ Public Class FileWiper
         Dim s As Integer
         Dim t As TimeSpan
 
-        Const INTWIPE_CHUNCK As Integer = 7
+        Const INTWIPE_CHUNK As Integer = 7
 
         ' After a cancel no further file is touched.
         If TheClass.ProgressCancel Then Exit Sub
@@ -305,13 +305,12 @@ Public Class FileWiper
             total_size = fw.Length
             fw.Seek(0, IO.SeekOrigin.Begin)
             total_read = 0
-            ' 1 And True evaluates to nonzero, so this reduces to total_size > 0. A zero-byte file
-            ' skips overwriting but is still renamed and deleted.
-            While (1 And total_size > 0)
+            ' A zero-byte file skips overwriting but is still renamed and deleted.
+            While total_size > 0
                 'This is just legacy code, the original S.O. from which this code
                 'is derived was two small files overwrited with a simple pattern
                 'I have hard-coded this to 8 so we overrite 8 bytes at a time
-                ch_ulen = INTWIPE_CHUNCK
+                ch_ulen = INTWIPE_CHUNK
                 ' Example for a 20-byte file: two full chunks of 8 bytes, then ch_ulen = 20 - 16 -
                 ' 1 = 3, which writes the last 4 bytes.
                 If (total_read + ch_ulen + 1) > total_size Then
@@ -339,7 +338,7 @@ Public Class FileWiper
                 'update the UI with current progress
                 cbProgress.Invoke(iPercentDone, sFile, i)
 
-                'decide to cancel this FUCKER!
+                'decide whether to cancel
                 If TheClass.ProgressCancel = True Then
                     fw.Flush()
                     fw.Close()
@@ -347,7 +346,7 @@ Public Class FileWiper
                 End If
 
                 'do we have enough for another chunk
-                If ch_ulen < INTWIPE_CHUNCK Then
+                If ch_ulen < INTWIPE_CHUNK Then
                     Exit While
                 End If
             End While
@@ -394,13 +393,13 @@ Public Class FileWiper
         'generate a random number 
         rnd2 = New Random
         ' The value runs from 0 to 999,999,999. Seven copies of 123 give "123123123123123123123".
-        FS = rnd2.Next(0, 1000000000)
+        randomNumber = rnd2.Next(0, 1000000000)
 
         ' Rename the file name to zeros, then to a random number
         ' Note: this is presently a non-recursive function -- it won't descend into folders
         ' we could do that below by calling an internal function.
         fi.MoveTo(oldParent + "000000000000000000000000000000000000000000000000000000000000000000000000000000000000000")
-        fi.MoveTo(oldParent & FS & FS & FS & FS & FS & FS & FS)
+        fi.MoveTo(oldParent & randomNumber & randomNumber & randomNumber & randomNumber & randomNumber & randomNumber & randomNumber)
         'delete the file
         fi.Delete()
 

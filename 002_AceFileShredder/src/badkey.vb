@@ -20,11 +20,11 @@ Public Class badkey
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChange.Click
+    Private Sub cmdChange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChange.Click
         globals.AppContext.SwitchTo(New key, False)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReact.Click
+    Private Sub cmdReact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReact.Click
         ' Dropped from topmost so the browser opened next can appear in front.
         Me.TopMost = False
         Dim sWebLink As String = "http://www.shredder-vendor.example/badkey.cgi?serial=" & globals.myAPI.ProductKey & "&hcode=" & globals.myAPI.HDDSerial

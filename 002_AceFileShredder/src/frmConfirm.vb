@@ -43,7 +43,7 @@ Public Class frmConfirm
     End Sub
 
 
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmConfirm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Stays empty unless one of the buttons is clicked.
         ConfirmResponse = ""
 
@@ -61,11 +61,11 @@ Public Class frmConfirm
 
     End Sub
 
-    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmConfirm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         BackgroundImage = frmBackground(Me.Width, Me.Height)
     End Sub
 
-    Private Sub frmMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub frmConfirm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
     End Sub
 

@@ -19,18 +19,18 @@ Module gui
         Dim surface As Bitmap = New Bitmap(width, height)
         Dim drawingSurface As Graphics = Graphics.FromImage(surface)
         Dim brush As New LinearGradientBrush(New Rectangle(0, 0, width, height), ColorTranslator.FromHtml("#525252"), ColorTranslator.FromHtml("#a0a0a0"), 0.0F)
-        Dim circularblend As New ColorBlend()
-        Dim colors(2) As Color, fcircularpoints(2) As Single
+        Dim blend As New ColorBlend()
+        Dim colors(2) As Color, positions(2) As Single
         colors(0) = ColorTranslator.FromHtml("#525252")
         colors(1) = ColorTranslator.FromHtml("#a0a0a0")
         colors(2) = ColorTranslator.FromHtml("#525252")
 
-        fcircularpoints(0) = 0.0F
-        fcircularpoints(1) = 0.5F
-        fcircularpoints(2) = 1.0F
-        circularblend.Colors = colors
-        circularblend.Positions = fcircularpoints
-        brush.InterpolationColors = circularblend
+        positions(0) = 0.0F
+        positions(1) = 0.5F
+        positions(2) = 1.0F
+        blend.Colors = colors
+        blend.Positions = positions
+        brush.InterpolationColors = blend
         Try
             drawingSurface.FillRectangle(brush, New Rectangle(0, 0, width, height))
         Catch ex As InvalidOperationException
