@@ -26,7 +26,7 @@ Public Class DirFileListTests
         Assert.True(dialog.Remember)
         CallPrivate(dialog, "btnYes_Click", Nothing, EventArgs.Empty)
         Assert.Equal(DialogResult.Yes, dialog.DialogResult)
-        CallPrivate(dialog, "Button1_Click", Nothing, EventArgs.Empty)
+        CallPrivate(dialog, "btnNo_Click", Nothing, EventArgs.Empty)
         Assert.Equal(DialogResult.No, dialog.DialogResult)
     End Sub
 End Class

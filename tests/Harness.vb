@@ -282,7 +282,7 @@ Module Child
                 For Each f As Form In Application.OpenForms
                     If WasShown(f) AndAlso f.Visible AndAlso Not f.Modal AndAlso Not seen.Contains(f) Then
                         seen.Add(f)
-                        If drop <> "" AndAlso TypeOf f Is frmMain Then f.BeginInvoke(Sub() CallPrivate(f, "Label1_DragDrop", CType(f, frmMain).Label1, DropOf(drop.Split("|"c))))
+                        If drop <> "" AndAlso TypeOf f Is frmMain Then f.BeginInvoke(Sub() CallPrivate(f, "lblDrop_DragDrop", CType(f, frmMain).lblDrop, DropOf(drop.Split("|"c))))
                         Thread.Sleep(1000 * Val(Environment.GetEnvironmentVariable("CHILD_LINGER")))
                         f.Invoke(Sub() Print(f))
                         ' Ended from the window's thread: from this one, Mono was seen to stall for a minute.

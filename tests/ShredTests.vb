@@ -59,7 +59,7 @@ Public Class ShredTests
         Dim b As String = NewFile("b.txt", 20)
         Dim maxPass As Integer
         Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a, b))
+            CallPrivate(f, "lblDrop_DragDrop", f.lblDrop, DropOf(a, b))
             WaitFor(Function()
                         maxPass = Math.Max(maxPass, TheClass.ProgressPass)
                         Return f.lblStatus3.Text.EndsWith("Done.")
@@ -77,7 +77,7 @@ Public Class ShredTests
         Dim locked As String = NewFile("locked.txt", 100)
         Dim after As String = NewFile("after.txt", 100)
         Using lock As New FileStream(locked, FileMode.Open, FileAccess.Read, FileShare.None), closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(locked, after))
+            CallPrivate(f, "lblDrop_DragDrop", f.lblDrop, DropOf(locked, after))
             WaitFor(Function() f.imgChecked6.Visible, 20)
         End Using
         Assert.False(File.Exists(after))
@@ -125,7 +125,7 @@ Public Class ShredTests
         Dim a As String = NewFile("dropped.bin", 100000)
         Dim b As String = NewFile("dropped-next.bin", 100)
         Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a, b))
+            CallPrivate(f, "lblDrop_DragDrop", f.lblDrop, DropOf(a, b))
             WaitFor(Function() TheClass.ProgressPass >= 2)
             CallPrivate(f, "cmdShredFiles_Click", Nothing, EventArgs.Empty)
             Pump(500)
@@ -147,7 +147,7 @@ Public Class ShredTests
         Dim started As DateTime = DateTime.Now.AddSeconds(-1)
         Dim maxPass As Integer
         Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(a))
+            CallPrivate(f, "lblDrop_DragDrop", f.lblDrop, DropOf(a))
             WaitFor(Function()
                         maxPass = Math.Max(maxPass, TheClass.ProgressPass)
                         Return f.imgChecked6.Visible
@@ -232,7 +232,7 @@ Public Class ShredTests
         NewFile("folder/sub/one.txt", 30)
         NewFile("folder/sub/deeper/two.txt", 30)
         Using closer As New DialogCloser(DialogResult.OK)
-            CallPrivate(f, "Label1_DragDrop", f.Label1, DropOf(folder))
+            CallPrivate(f, "lblDrop_DragDrop", f.lblDrop, DropOf(folder))
             WaitFor(Function() Not Directory.Exists(folder) AndAlso f.imgChecked6.Visible)
         End Using
         Assert.Empty(Directory.GetFileSystemEntries(work))
@@ -247,11 +247,11 @@ Public Class ShredTests
         Assert.True(drive IsNot Nothing AndAlso drive.Length > 1 AndAlso New DriveInfo(drive).Name.TrimEnd("/"c) = drive.TrimEnd("/"c) AndAlso New DriveInfo(drive).TotalSize < 64000000,
                     "WIPE_TEST_DRIVE must name a small loop-mounted drive of its own: see .ci/run")
         Dim f As frmMain = NewMain()
-        Dim before As String = f.Label1.Text
+        Dim before As String = f.lblDrop.Text
         Using closer As New DialogCloser(New Action(Of Form)(Sub(d) CType(d, frmWipe).btnWipeFreeSpace.PerformClick()))
             CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
         End Using
-        Assert.Equal(before, f.Label1.Text)
+        Assert.Equal(before, f.lblDrop.Text)
         Assert.True(f.Enabled)
         Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
 
@@ -274,7 +274,7 @@ Public Class ShredTests
         End Using
         watching = False
         watcher.Join()
-        Assert.StartsWith("All Free Disk Space On Drive " & drive & " Has Been Successfully Wiped.", f.Label1.Text)
+        Assert.StartsWith("All Free Disk Space On Drive " & drive & " Has Been Successfully Wiped.", f.lblDrop.Text)
         Assert.True(f.Enabled)
         ' The mark is checked before each fill file: seen at most one 10,000-byte file above it.
         Assert.True(least < 110000, "least free: " & least)
@@ -293,7 +293,7 @@ Public Class ShredTests
                                                              End Sub))
             CallPrivate(f, "btnWipeFreeSpace_Click", Nothing, EventArgs.Empty)
         End Using
-        Assert.StartsWith("Disk Wipe Canceled On Drive " & drive, f.Label1.Text)
+        Assert.StartsWith("Disk Wipe Canceled On Drive " & drive, f.lblDrop.Text)
         Assert.Empty(Directory.GetFiles(drive, "wipe*.dat"))
         Assert.Equal("Wipe Free Disk Space...", f.btnWipeFreeSpace.Text)
 
@@ -327,7 +327,7 @@ Public Class ShredTests
     Public Sub ConfirmShredDialogAnswersWithItsButtons()
         For Each answer As DialogResult In {DialogResult.OK, DialogResult.Cancel}
             ' A button that does nothing is followed by Abort, so the dialog still ends.
-            Using d As New Dialog1, closer As New DialogCloser(New Action(Of Form)(Sub(f) CallPrivate(If(answer = DialogResult.OK, CType(f, Dialog1).cmdHide, CType(f, Dialog1).FsButton1), "OnClick", EventArgs.Empty)), DialogResult.Abort)
+            Using d As New Dialog1, closer As New DialogCloser(New Action(Of Form)(Sub(f) CallPrivate(If(answer = DialogResult.OK, CType(f, Dialog1).cmdConfirm, CType(f, Dialog1).cmdCancel), "OnClick", EventArgs.Empty)), DialogResult.Abort)
                 Assert.Equal(answer, d.ShowDialog())
             End Using
         Next

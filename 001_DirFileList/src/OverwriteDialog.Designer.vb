@@ -21,12 +21,12 @@ Partial Class OverwriteDialog
     'Do not modify it using the code editor.
     Friend WithEvents lblInfo As System.Windows.Forms.Label
     Friend WithEvents btnYes As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnNo As System.Windows.Forms.Button
     Friend WithEvents chkRemember As System.Windows.Forms.CheckBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.lblInfo = New System.Windows.Forms.Label
         Me.btnYes = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnNo = New System.Windows.Forms.Button
         Me.chkRemember = New System.Windows.Forms.CheckBox
         Me.SuspendLayout()
         '
@@ -45,13 +45,13 @@ Partial Class OverwriteDialog
         Me.btnYes.TabIndex = 1
         Me.btnYes.Text = "Yes"
         '
-        'Button1
+        'btnNo
         '
-        Me.Button1.Location = New System.Drawing.Point(72, 44)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(60, 23)
-        Me.Button1.TabIndex = 2
-        Me.Button1.Text = "No"
+        Me.btnNo.Location = New System.Drawing.Point(72, 44)
+        Me.btnNo.Name = "btnNo"
+        Me.btnNo.Size = New System.Drawing.Size(60, 23)
+        Me.btnNo.TabIndex = 2
+        Me.btnNo.Text = "No"
         '
         'chkRemember
         '
@@ -66,7 +66,7 @@ Partial Class OverwriteDialog
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(278, 70)
         Me.Controls.Add(Me.chkRemember)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnNo)
         Me.Controls.Add(Me.btnYes)
         Me.Controls.Add(Me.lblInfo)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow

@@ -51,7 +51,7 @@ Friend Class OverwriteDialog
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNo.Click
         Me.DialogResult = DialogResult.No
 
     End Sub

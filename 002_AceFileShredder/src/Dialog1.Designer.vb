@@ -19,22 +19,22 @@ Partial Class Dialog1
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.FsButton1 = New fsButton.fsButton
+        Me.cmdCancel = New fsButton.fsButton
         Me.chkSetting = New System.Windows.Forms.CheckBox
         Me.Label7 = New System.Windows.Forms.Label
-        Me.cmdHide = New fsButton.fsButton
+        Me.cmdConfirm = New fsButton.fsButton
         Me.SuspendLayout()
         '
-        'FsButton1
+        'cmdCancel
         '
-        Me.FsButton1.ButtonTheme = fsButton.fsButton.Themes.Custom
-        Me.FsButton1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.FsButton1.Location = New System.Drawing.Point(314, 69)
-        Me.FsButton1.Name = "FsButton1"
-        Me.FsButton1.Size = New System.Drawing.Size(118, 28)
-        Me.FsButton1.TabIndex = 62
-        Me.FsButton1.Text = "&No, Cancel Shred"
-        Me.FsButton1.ThemeColor = System.Drawing.Color.Empty
+        Me.cmdCancel.ButtonTheme = fsButton.fsButton.Themes.Custom
+        Me.cmdCancel.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdCancel.Location = New System.Drawing.Point(314, 69)
+        Me.cmdCancel.Name = "cmdCancel"
+        Me.cmdCancel.Size = New System.Drawing.Size(118, 28)
+        Me.cmdCancel.TabIndex = 62
+        Me.cmdCancel.Text = "&No, Cancel Shred"
+        Me.cmdCancel.ThemeColor = System.Drawing.Color.Empty
         '
         'chkSetting
         '
@@ -59,26 +59,26 @@ Partial Class Dialog1
         Me.Label7.TabIndex = 60
         Me.Label7.Text = "Are you sure you want to delete the selected items? "
         '
-        'cmdHide
+        'cmdConfirm
         '
-        Me.cmdHide.ButtonTheme = fsButton.fsButton.Themes.Custom
-        Me.cmdHide.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmdHide.Location = New System.Drawing.Point(189, 69)
-        Me.cmdHide.Name = "cmdHide"
-        Me.cmdHide.Size = New System.Drawing.Size(118, 28)
-        Me.cmdHide.TabIndex = 59
-        Me.cmdHide.Text = "&Yes, Confirm Shred"
-        Me.cmdHide.ThemeColor = System.Drawing.Color.Empty
+        Me.cmdConfirm.ButtonTheme = fsButton.fsButton.Themes.Custom
+        Me.cmdConfirm.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdConfirm.Location = New System.Drawing.Point(189, 69)
+        Me.cmdConfirm.Name = "cmdConfirm"
+        Me.cmdConfirm.Size = New System.Drawing.Size(118, 28)
+        Me.cmdConfirm.TabIndex = 59
+        Me.cmdConfirm.Text = "&Yes, Confirm Shred"
+        Me.cmdConfirm.ThemeColor = System.Drawing.Color.Empty
         '
         'Dialog1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(444, 112)
-        Me.Controls.Add(Me.FsButton1)
+        Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.chkSetting)
         Me.Controls.Add(Me.Label7)
-        Me.Controls.Add(Me.cmdHide)
+        Me.Controls.Add(Me.cmdConfirm)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -90,9 +90,9 @@ Partial Class Dialog1
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents FsButton1 As fsButton.fsButton
+    Friend WithEvents cmdCancel As fsButton.fsButton
     Friend WithEvents chkSetting As System.Windows.Forms.CheckBox
     Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents cmdHide As fsButton.fsButton
+    Friend WithEvents cmdConfirm As fsButton.fsButton
 
 End Class

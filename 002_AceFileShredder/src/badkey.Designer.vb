@@ -18,19 +18,19 @@ Partial Class badkey
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblMessage = New System.Windows.Forms.Label
         Me.cmdReact = New fsButton.fsButton
         Me.cmdChange = New fsButton.fsButton
         Me.SuspendLayout()
         '
-        'Label1
+        'lblMessage
         '
-        Me.Label1.BackColor = System.Drawing.Color.Transparent
-        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label1.Location = New System.Drawing.Point(80, 8)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(365, 96)
-        Me.Label1.TabIndex = 1
+        Me.lblMessage.BackColor = System.Drawing.Color.Transparent
+        Me.lblMessage.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblMessage.Location = New System.Drawing.Point(80, 8)
+        Me.lblMessage.Name = "lblMessage"
+        Me.lblMessage.Size = New System.Drawing.Size(365, 96)
+        Me.lblMessage.TabIndex = 1
         '
         'cmdReact
         '
@@ -60,7 +60,7 @@ Partial Class badkey
         Me.ClientSize = New System.Drawing.Size(570, 110)
         Me.Controls.Add(Me.cmdChange)
         Me.Controls.Add(Me.cmdReact)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblMessage)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -72,7 +72,7 @@ Partial Class badkey
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblMessage As System.Windows.Forms.Label
     Friend WithEvents cmdReact As fsButton.fsButton
     Friend WithEvents cmdChange As fsButton.fsButton
 

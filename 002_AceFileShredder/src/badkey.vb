@@ -39,7 +39,7 @@ Public Class badkey
     Private Sub badkey_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         gui.adjustforDPI(Me, 0, 0)
 
-        Label1.Text = globals.Resources.GetString("BAD_KEY")
+        lblMessage.Text = globals.Resources.GetString("BAD_KEY")
 
         BackgroundImage = gui.frmBackground(Me.Width, Me.Height)
     End Sub

@@ -20,7 +20,7 @@ Partial Class frmAbout
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents cmdClose As System.Windows.Forms.Button
     Friend WithEvents lblLisc As System.Windows.Forms.Label
-    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkWebsite As System.Windows.Forms.LinkLabel
     Friend WithEvents lblVer As System.Windows.Forms.Label
     Friend WithEvents cmdOk As fsButton.fsButton
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -28,7 +28,7 @@ Partial Class frmAbout
         Me.Label2 = New System.Windows.Forms.Label()
         Me.lblLisc = New System.Windows.Forms.Label()
         Me.cmdClose = New System.Windows.Forms.Button()
-        Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
+        Me.lnkWebsite = New System.Windows.Forms.LinkLabel()
         Me.cmdOk = New fsButton.fsButton()
         Me.SuspendLayout()
         '
@@ -72,17 +72,17 @@ Partial Class frmAbout
         Me.cmdClose.TabIndex = 4
         Me.cmdClose.Text = "&Ok"
         '
-        'LinkLabel1
+        'lnkWebsite
         '
-        Me.LinkLabel1.BackColor = System.Drawing.Color.Transparent
-        Me.LinkLabel1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LinkLabel1.Location = New System.Drawing.Point(96, 48)
-        Me.LinkLabel1.Name = "LinkLabel1"
-        Me.LinkLabel1.Size = New System.Drawing.Size(152, 19)
-        Me.LinkLabel1.TabIndex = 5
-        Me.LinkLabel1.TabStop = True
-        Me.LinkLabel1.Text = "http://www.contoso.example/"
-        Me.LinkLabel1.VisitedLinkColor = System.Drawing.Color.Blue
+        Me.lnkWebsite.BackColor = System.Drawing.Color.Transparent
+        Me.lnkWebsite.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lnkWebsite.Location = New System.Drawing.Point(96, 48)
+        Me.lnkWebsite.Name = "lnkWebsite"
+        Me.lnkWebsite.Size = New System.Drawing.Size(152, 19)
+        Me.lnkWebsite.TabIndex = 5
+        Me.lnkWebsite.TabStop = True
+        Me.lnkWebsite.Text = "http://www.contoso.example/"
+        Me.lnkWebsite.VisitedLinkColor = System.Drawing.Color.Blue
         '
         'cmdOk
         '
@@ -100,7 +100,7 @@ Partial Class frmAbout
         Me.AcceptButton = Me.cmdClose
         Me.ClientSize = New System.Drawing.Size(442, 158)
         Me.Controls.Add(Me.cmdOk)
-        Me.Controls.Add(Me.LinkLabel1)
+        Me.Controls.Add(Me.lnkWebsite)
         Me.Controls.Add(Me.cmdClose)
         Me.Controls.Add(Me.lblLisc)
         Me.Controls.Add(Me.Label2)

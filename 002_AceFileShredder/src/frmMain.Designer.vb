@@ -34,7 +34,7 @@ Partial Class frmMain
     Friend WithEvents lblCopyright As System.Windows.Forms.Label
     Friend WithEvents lnkKey As System.Windows.Forms.LinkLabel
     Friend WithEvents pbBar As System.Windows.Forms.ProgressBar
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblDrop As System.Windows.Forms.Label
     Friend WithEvents rdoDoD As System.Windows.Forms.RadioButton
     Friend WithEvents rdoQuick As System.Windows.Forms.RadioButton
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
@@ -90,7 +90,7 @@ Partial Class frmMain
         Me.lblCopyright = New System.Windows.Forms.Label
         Me.lnkKey = New System.Windows.Forms.LinkLabel
         Me.pbBar = New System.Windows.Forms.ProgressBar
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblDrop = New System.Windows.Forms.Label
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.lblStatus1 = New System.Windows.Forms.Label
@@ -355,18 +355,18 @@ Partial Class frmMain
         Me.pbBar.Size = New System.Drawing.Size(425, 15)
         Me.pbBar.TabIndex = 41
         '
-        'Label1
+        'lblDrop
         '
-        Me.Label1.AllowDrop = True
-        Me.Label1.BackColor = System.Drawing.Color.White
-        Me.Label1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Label1.ForeColor = System.Drawing.Color.Gray
-        Me.Label1.Location = New System.Drawing.Point(12, 108)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(425, 159)
-        Me.Label1.TabIndex = 42
-        Me.Label1.Text = "Drag Files or Folders Here to Shred"
-        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblDrop.AllowDrop = True
+        Me.lblDrop.BackColor = System.Drawing.Color.White
+        Me.lblDrop.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblDrop.ForeColor = System.Drawing.Color.Gray
+        Me.lblDrop.Location = New System.Drawing.Point(12, 108)
+        Me.lblDrop.Name = "lblDrop"
+        Me.lblDrop.Size = New System.Drawing.Size(425, 159)
+        Me.lblDrop.TabIndex = 42
+        Me.lblDrop.Text = "Drag Files or Folders Here to Shred"
+        Me.lblDrop.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'OpenFileDialog1
         '
@@ -537,7 +537,7 @@ Partial Class frmMain
         Me.Controls.Add(Me.lblStatus3)
         Me.Controls.Add(Me.lblStatus2)
         Me.Controls.Add(Me.lblStatus1)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblDrop)
         Me.Controls.Add(Me.pbBar)
         Me.Controls.Add(Me.lnkKey)
         Me.Controls.Add(Me.lblCopyright)

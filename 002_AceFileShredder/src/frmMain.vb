@@ -217,11 +217,11 @@ Public Class frmMain
         End Try
     End Sub
 
-    Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.Click
+    Private Sub lblDrop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblDrop.Click
 
     End Sub
 
-    Private Sub Label1_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Label1.DragDrop
+    Private Sub lblDrop_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lblDrop.DragDrop
         ' A drop is ignored while a file shred or disk wipe is running. Busy is detected by button
         ' captions that differ from the designer text, or by a non-zero progress bar, so these
         ' strings must match the designer exactly.
@@ -239,7 +239,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Label1_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Label1.DragEnter
+    Private Sub lblDrop_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lblDrop.DragEnter
         If frmConfirm.Visible = True Then Exit Sub
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
@@ -332,7 +332,7 @@ Public Class frmMain
 
         scramble = chkScramble.Checked
 
-        Label1.Text = ""
+        lblDrop.Text = ""
         If _DoD = True Then
             TheClass.ProgressPercent = 0
             ' The secure method runs 13 passes and quick shred runs 1.
@@ -535,7 +535,7 @@ Public Class frmMain
                     If lastPerc < 0 Then lastPerc = 0
                     pbBar.Value = lastPerc
 
-                    Label1.Text = "Wiping Free Space On Drive " & DriveLetter & ControlChars.NewLine & lastPerc & "% complete"
+                    lblDrop.Text = "Wiping Free Space On Drive " & DriveLetter & ControlChars.NewLine & lastPerc & "% complete"
 
                     ' The button caption is the cancel flag. A second click on the button sets it
                     ' back to the idle text, and this check sees that after the current chunk. The
@@ -554,10 +554,10 @@ Public Class frmMain
                                 SafeKill(pDrive & files(Count))
                             End If
                         Next
-                        Label1.Text = "Disk Wipe Canceled"
+                        lblDrop.Text = "Disk Wipe Canceled"
 
                         If DriveLetter <> "" Then
-                            Label1.Text = Label1.Text & " On Drive " & DriveLetter
+                            lblDrop.Text = lblDrop.Text & " On Drive " & DriveLetter
                         End If
 
                         pbBar.Value = 0
@@ -580,7 +580,7 @@ Public Class frmMain
 
             ad = fs.Drives(pDrive)
             freeD = ad.TotalSize
-            Label1.Text = "All Free Disk Space On Drive " & DriveLetter & " Has Been Successfully Wiped." & ControlChars.NewLine & lastFreeD & " bytes wiped, total disk size " & freeD & " bytes"
+            lblDrop.Text = "All Free Disk Space On Drive " & DriveLetter & " Has Been Successfully Wiped." & ControlChars.NewLine & lastFreeD & " bytes wiped, total disk size " & freeD & " bytes"
             pbBar.Value = 0
         Catch ex As Exception
             ' A failed create or write ends the wipe: the fill files made so far are deleted, and
@@ -589,7 +589,7 @@ Public Class frmMain
                 If InStr(fillFile, "wipe9081720918") <> 0 Then SafeKill(pDrive & fillFile)
             Next
             pbBar.Value = 0
-            Label1.Text = "Disk Wipe Failed On Drive " & DriveLetter
+            lblDrop.Text = "Disk Wipe Failed On Drive " & DriveLetter
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Disk Wipe Failed")
         End Try
         ' This is reached after a finished wipe or after a failed one. Either way the shred
@@ -641,7 +641,7 @@ Public Class frmMain
         rdoQuick.Enabled = True : rdoDoD.Enabled = True
         cmdShredFiles.Text = "&Shred Files..."
         lblStatus4.Text = "Randomizing File Properies, Date, and Time..."
-        Label1.Text = "Drag Files or Folders Here to Shred"
+        lblDrop.Text = "Drag Files or Folders Here to Shred"
     End Sub
 
     ''' <summary>
@@ -770,7 +770,7 @@ Public Class frmMain
     ''' <summary>
     ''' Hovering a new drag over the box clears old results, but only while idle.
     ''' </summary>
-    Private Sub Label1_DragOver(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Label1.DragOver
+    Private Sub lblDrop_DragOver(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lblDrop.DragOver
         If cmdShredFiles.Text <> "&Shred Files..." Or cmdShredFolders.Text <> "&Shred Folders..." Or btnWipeFreeSpace.Text <> "Wipe Free Disk Space..." Or pbBar.Value <> 0 Then Exit Sub
         ClearLabels()
     End Sub
