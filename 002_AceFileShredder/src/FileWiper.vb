@@ -41,20 +41,21 @@ Public Class FileWiper
         If TheClass.ProgressCancel Then Exit Sub
 
         ' shuffle name of folder
-        Dim dir2 As New System.IO.DirectoryInfo(folder)
+        Dim folderInfo As New System.IO.DirectoryInfo(folder)
         ' Parent is Nothing for a drive root, so the folder must have a parent directory.
-        Dim oldParent As String = dir2.Parent.FullName
-        Dim oldname As String = dir2.Name
+        Dim oldParent As String = folderInfo.Parent.FullName
+        Dim oldname As String = folderInfo.Name
         Dim newname As String
         ' Retries until the name differs, so the move never targets the folder's own path.
         Do
             newname = GenName(oldname.Length) ' a random name
         Loop While newname = oldname
-        ' MoveTo repoints dir2 at the new path, so the Delete below removes the renamed folder.
-        dir2.MoveTo(System.IO.Path.Combine(oldParent, newname))
+        ' MoveTo repoints folderInfo at the new path, so the Delete below removes the renamed
+        ' folder.
+        folderInfo.MoveTo(System.IO.Path.Combine(oldParent, newname))
 
         ' delete it
-        dir2.Delete(True)
+        folderInfo.Delete(True)
         Return
     End Sub
 
