@@ -4,7 +4,7 @@
 # Uses the DISPLAY it is given. LICENCE_PORT picks the stand-in's port (default: a random one).
 set -eu
 root="$(cd "$(dirname "$0")" && pwd)"
-app="$root/002_AceFileShredder/src/bin/Debug/net48/AceFileShredder.exe"
+app="$root/AceFileShredder/src/bin/Debug/net48/AceFileShredder.exe"
 server="$root/stubs/LicenceServer/bin/Debug/net48/LicenceServer.exe"
 port="${LICENCE_PORT:-$((20000 + RANDOM % 40000))}"
 
