@@ -5,4 +5,5 @@
 set -eu
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
-dotnet test Shredder.slnx --logger "console;verbosity=normal" "$@"
+dotnet build Shredder.slnx
+dotnet test Shredder.slnx --no-build --logger "console;verbosity=normal" "$@"
